@@ -1,0 +1,674 @@
+Imports System.Xml
+Imports System.IO
+Imports JalreZo.inforouter
+Imports System.ComponentModel
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Logs in with the typed credentials, saves them to the connection's config.ini, and records
+    ''' the connection in the current job's connection.txt. irauth stays "NO" unless login succeeds.
+    ''' </summary>
+    Private Sub testconnec()
+        irauth = "NO"
+        connectionb.ToolTipText = "NO"
+        errorcon.Text = ""
+        connectb.Enabled = False
+        Dim node As TreeNode
+        Dim connectionFile As String = connectionsfolder
+        'Create node from connection url in textbox if it is enabled otherwise get the node from the list of connections box
+        If irurl.Enabled = True Then node = conlist.Nodes.Add(irurl.Text) Else node = conlist.SelectedNode
+        Me.Cursor = Cursors.WaitCursor
+        Dim ws As srv = New srv
+        Try
+            srvurl = irurl.Text
+            ' Appends srv.asmx with exactly one slash whether or not the URL already ends in one.
+            If srvurl.EndsWith("/") = True Then srvurl = srvurl & "srv.asmx" Else srvurl = srvurl & "/srv.asmx"
+            ws.Url = srvurl
+            Dim rElement As XmlElement = ws.AuthenticateUser(uname.Text, upass.Text)
+            Dim retstring As String = rElement.GetAttribute("success")
+            If rElement.GetAttribute("success") = "true" Then
+                irauth = rElement.GetAttribute("ticket")
+                'If connection is using a newly entered webserivce url then create a new config file and connection files folders. Do this check by looking at whether the ir url textbox is enabled or not
+                If irurl.Enabled = True Then
+                    Dim odir As String = irurl.Text
+                    odir = odir.Replace(":", "-")
+                    odir = odir.Replace("//", "(")
+                    odir = odir.Replace("/", ")")
+                    My.Computer.FileSystem.CreateDirectory(connectionsfolder & odir)
+                    connectionFile = connectionFile & odir & "\config.ini"
+                    node.Tag = connectionsfolder & odir & "\"
+                    irurl.Enabled = False
+                Else
+                    connectionFile = node.Tag + "config.ini"
+                End If
+
+                'Create connection file
+                Dim sw As StreamWriter
+                ' The file is first overwritten with an empty settings skeleton. It is then loaded
+                ' and filled through XElement, so the values are written as XML element content.
+                sw = New StreamWriter(connectionFile, False)
+                With sw
+                    .WriteLine("<?xml version=""1.0"" encoding=""utf-8""?>")
+                    .WriteLine("<settings>")
+                    .WriteLine(" <webserviceurl></webserviceurl>")
+                    .WriteLine(" <username></username>")
+                    .WriteLine(" <password></password>")
+                    .WriteLine("</settings>")
+                    .Close()
+                End With
+                'Save connection settings to connection file
+                Dim xe As XElement
+                Dim passstore As String
+                xe = XElement.Load(connectionFile)
+                passstore = upass.Text
+                xe.Element("webserviceurl").Value = irurl.Text
+                xe.Element("username").Value = uname.Text
+                xe.Element("password").Value = wrapper.EncryptData(upass.Text)
+                xe.Save(connectionFile)
+                connectionb.ToolTipText = irurl.Text
+                'Enable / Disable settings based on connection success / failure
+                errorcon.Text = "Connection OK"
+
+                'Save last connection to file, this will be loaded when app restarts
+                Dim wjob As String = currentjobname
+                ' When the job list is shown, its selected job takes the place of the current job
+                ' name.
+                If joblist.Visible = True Then wjob = joblist.Text
+                Dim job As String = jobsfolder & wjob & "\"
+                My.Computer.FileSystem.CreateDirectory(job)
+                Dim sw2 As New StreamWriter(job & "connection.txt", False)
+                sw2.WriteLine(node.Tag)
+                ' The saved location is kept only when this connection folder matches the one the
+                ' location was recorded under. Otherwise currentpath is reset to "NO" and a new
+                ' location must be chosen.
+                If node.Tag = cpconnection.Text Then
+                    currentpath = cpconnection.Tag
+                    locationb.ToolTipText = cpconnection.Tag
+                    locationb.BackColor = Color.PaleGreen
+                Else
+                    currentpath = "NO"
+                    locationb.ToolTipText = "Location..."
+                    locationb.BackColor = Color.MistyRose
+                End If
+                currentconnection = node.Tag
+                sw2.Close()
+                locationb.Enabled = True
+                custompropertyb.Enabled = True
+                othersetb.Enabled = True
+                runbatchb.Enabled = True
+                conlist.SelectedNode = node
+                checkoption()
+            Else
+                ' A node added at the top for a newly typed URL is removed again when login fails.
+                ' A node picked from the list is left in place.
+                If irurl.Enabled = True Then conlist.Nodes.Remove(node)
+                Me.Cursor = Cursors.Default
+                errorcon.Text = rElement.GetAttribute("error")
+            End If
+        Catch ex As Exception
+            If irurl.Enabled = True Then conlist.Nodes.Remove(node)
+            Me.Cursor = Cursors.Default
+            errorcon.Text = "Could not connect to the infoRouter web service,  please check the connection settings"
+        Finally
+            ws = Nothing
+        End Try
+        ' Reached on success and on every failure path, so the cursor and connect button are
+        ' always restored.
+        Me.Cursor = Cursors.Default
+        connectb.Enabled = True
+
+    End Sub
+    Private Sub errorcon_TextChanged(sender As Object, e As System.EventArgs) Handles errorcon.TextChanged
+        Try
+            ' The green state depends on the exact text "Connection OK" that testconnec writes.
+            If errorcon.Text = "" Then
+                errorcon.Visible = False
+            ElseIf errorcon.Text = "Connection OK" Then
+                errorcon.ForeColor = Color.Green
+                errorcon.Visible = True
+            Else
+                errorcon.ForeColor = Color.Red
+                errorcon.Visible = True
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub geldoma_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles geldoma.DoWork
+        loadlibrary()
+    End Sub
+    ''' <summary>
+    ''' Runs on the geldoma worker and fills the off-screen ffl tree. RunWorkerCompleted copies it
+    ''' into tirfolders on the UI thread.
+    ''' </summary>
+    Private Sub loadlibrary()
+        ffl = New TreeView
+        ' validticket is expected to set irauth. "NO" afterwards means there is no usable ticket.
+        irauth = "NO"
+        validticket()
+        If irauth = "NO" Then
+            MsgBox("Unable to Connect to infoRouter. Please try again or contact support")
+            Exit Sub
+        End If
+        ffl.Nodes.Clear()
+        Dim ws As srv
+        Try
+            ws = New srv
+            ws.Url = srvurl
+            Dim rElement As XmlElement = ws.GetDomains(irauth)
+            If rElement.GetAttribute("success") = "true" Then
+                For Each domNode As XmlElement In rElement.GetElementsByTagName("domain")
+                    Dim domname As String = domNode.GetAttribute("DomainName")
+                    Dim ishidden As String = domNode.GetAttribute("IsHidden")
+                    ishidden = ishidden.ToLower
+                    ' Hidden libraries are never listed. sysadmin sees every other library without
+                    ' an access check.
+                    If ishidden <> "true" Then
+                        Dim addnode As Boolean = False
+                        'If user is not sysadmin check access on  the domain
+                        If currentusername = "sysadmin" Then
+                            addnode = True
+                        Else
+                            Dim rrElement As XmlElement = ws.GetAccessList(irauth, domname)
+                            If rrElement.GetAttribute("success") = "true" Then
+                                For Each acUser As XmlElement In rrElement.GetElementsByTagName("User")
+                                    Dim uname As String = acUser.GetAttribute("UserName")
+                                    uname = uname.ToLower
+                                    Dim cuser As String = currentusername.ToLower
+                                    ' User names are compared case-insensitively.
+                                    If uname = cuser Then
+                                        addnode = True
+                                        Exit For
+                                    End If
+                                Next
+                            Else
+                                Dim errore As String = rrElement.GetAttribute("error")
+                                ' When the access list itself is refused for "Insufficient
+                                ' rights", the library is still offered. It is dropped only if the
+                                ' error names the Read, No Access or List level.
+                                If errore.Contains("Insufficient rights") Then
+                                    If errore.Contains("(Read)") Or errore.Contains("(No Access)") Or errore.Contains("(List)") Then
+                                    Else
+                                        addnode = True
+                                    End If
+                                End If
+                            End If
+                        End If
+                        If addnode = True Then
+                            Dim mnode As TreeNode = ffl.Nodes.Add(domname)
+                            mnode.Tag = domname
+                        End If
+                    End If
+                Next
+            Else
+
+            End If
+            rElement = Nothing
+        Catch ex As Exception
+        Finally
+            ws = Nothing
+        End Try
+    End Sub
+    Private Sub geldoma_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles geldoma.RunWorkerCompleted
+        pinit.SendToBack()
+        tirfolders.Nodes.Clear()
+        With locationpanel
+            .BringToFront()
+            .Dock = DockStyle.Fill
+            .Visible = True
+
+        End With
+        ppanel3.Visible = False
+        auto1l.Items.Clear()
+        auto2l.Items.Clear()
+
+        If ffl.Nodes.Count > 0 Then
+            For Each j In ffl.Nodes
+                Dim mnode As TreeNode = tirfolders.Nodes.Add(CType(j, TreeNode).Text)
+                mnode.Tag = CType(j, TreeNode).Text
+            Next
+            Dim jobfolder As String = jobsfolder & currentjobname & "\"
+            Dim atend As Boolean = False
+            ' The path fields are loaded first so that fields already used in the path are not
+            ' offered again in auto1l.
+            loadcurrentpath()
+            Dim srsw As New System.IO.StreamReader(jobfolder & "fields.txt")
+            atend = False
+            Do Until atend = True
+                Dim fieldname As String = srsw.ReadLine
+                ' For strings, comparing with Nothing also matches "", so blank lines are skipped.
+                ' An empty file gives one ReadLine of Nothing before EndOfStream ends the loop.
+                If fieldname <> Nothing Then
+                    If auto2l.Items.Contains(fieldname) = False Then
+                        If auto1l.Items.Contains(fieldname) = False Then auto1l.Items.Add(fieldname)
+                    End If
+                End If
+                atend = srsw.EndOfStream
+
+            Loop
+            srsw.Close()
+            ppanel3.Visible = True
+        Else
+            ' The "NO" tag marks this placeholder, and AfterSelect ignores it.
+            Dim mnode As TreeNode = tirfolders.Nodes.Add("No Libraries Found")
+            mnode.Tag = "NO"
+            ppanel3.Visible = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Collects each &lt;name&gt; token of currentpath into auto2l in order, without duplicates.
+    ''' For example "Lib/&lt;Batch&gt;/&lt;Date&gt;/" gives Batch, then Date. A "&lt;" restarts the
+    ''' token, and an unclosed token at the end is dropped.
+    ''' </summary>
+    Private Sub loadcurrentpath()
+
+        auto2l.Items.Clear()
+        Dim ta As String = ""
+        Dim intag As Boolean = False
+        Dim charcount As Integer = 0
+        For Each char1 As Char In currentpath
+            charcount = charcount + 1
+            If CType(char1, String) = "<" Then
+                intag = True
+                ta = ""
+            ElseIf CType(char1, String) = ">" Then
+                intag = False
+            End If
+            If intag = True Then
+                If CType(char1, String) <> "<" Then
+                    ta = ta & char1
+                End If
+            Else
+                If CType(char1, String) = ">" Then
+                    If auto2l.Items.Contains(ta) = False Then
+                        auto2l.Items.Add(ta)
+                    End If
+                End If
+            End If
+
+        Next
+        samplepath.Text = currentpath
+    End Sub
+    Private Sub tirfolders_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tirfolders.AfterSelect
+        Try
+            Me.Cursor = Cursors.WaitCursor
+            selectnode = tirfolders.SelectedNode
+            If selectnode.Tag = "NO" Then
+            Else
+                foldll = New TreeView
+                ' Children are cleared before reloading so that selecting a node again does not
+                ' duplicate its subfolders.
+                selectnode.Nodes.Clear()
+                libfolders(selectnode)
+                makesamplepath()
+                selectnode.Expand()
+            End If
+            Me.Cursor = Cursors.Default
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+    Private Sub samplepath_TextChanged(sender As Object, e As System.EventArgs)
+        Try
+            Dim locationfile As String = jobsfolder & currentjobname & "\location.txt"
+            ' An empty path means no location. A failure to delete the location file, such as when
+            ' it is absent, is ignored.
+            If samplepath.Text = "" Then
+                currentpath = "NO"
+                Try
+                    My.Computer.FileSystem.DeleteFile(locationfile)
+                Catch ex As Exception
+
+                End Try
+
+            Else
+                currentpath = samplepath.Text
+                Dim sw As New StreamWriter(locationfile, False)
+                sw.WriteLine(samplepath.Text)
+                sw.Close()
+            End If
+            checkoption()
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Builds the node tag followed by one "&lt;field&gt;/" per entry of auto2l in list order. For
+    ''' example "Lib/Sub" with A and B gives "Lib/Sub/&lt;A&gt;/&lt;B&gt;/". With no node selected,
+    ''' the folder part before the first "&lt;" is kept.
+    ''' </summary>
+    Private Sub makesamplepath()
+        Dim sn As TreeNode = tirfolders.SelectedNode
+        Dim newpath As String = "/"
+        For Each fss In auto2l.Items
+            newpath = newpath & "<" & CType(fss, String) & ">/"
+        Next
+        If sn Is Nothing Then
+            Dim str As String = samplepath.Text
+            Dim s2 As String() = str.Split("<")
+            samplepath.Text = s2(0) & newpath
+        Else
+            samplepath.Text = sn.Tag + newpath
+        End If
+        ' Each pass collapses pairs of slashes, so repeated passes are needed for longer runs. For
+        ' example "///" becomes "//" and then "/".
+        samplepath.Text = samplepath.Text.Replace("//", "/")
+        samplepath.Text = samplepath.Text.Replace("//", "/")
+        samplepath.Text = samplepath.Text.Replace("//", "/")
+        samplepath.Text = samplepath.Text.Replace("//", "/")
+        samplepath.Text = samplepath.Text.Replace("//", "/")
+        Dim jobfolder As String = jobsfolder & currentjobname & "\"
+        Dim sw As New StreamWriter(jobfolder & "location.txt", False)
+        sw.WriteLine(samplepath.Text)
+        sw.Close()
+        currentpath = samplepath.Text
+        ' Node tags start with the library name and have no leading slash, so the first segment is
+        ' the library. For example "Lib/Sub/<A>/" gives "Lib". Changing library turns off the
+        ' saved custom property mapping by setting currentcp to "NO".
+        cpdomain.Text = samplepath.Text.Split("/")(0)
+        If Not (cpdomain.Text = cpdomain.Tag) Then
+            currentcp = "NO"
+        Else
+            currentcp = jobfolder & "customproperty.txt"
+        End If
+        locationb.ToolTipText = currentpath
+        checkoption()
+    End Sub
+    Private Sub libfolders(ByVal sn As TreeNode)
+        irauth = "NO"
+        validticket()
+        If irauth = "NO" Then
+            MsgBox("Unable to Connect to infoRouter. Please try again or contact support")
+            Exit Sub
+        End If
+        Dim ws As srv
+        Try
+            ws = New srv
+            ws.Url = srvurl
+            Dim rElement As XmlElement = ws.GetFolders(irauth, sn.Tag, True, False, True, False)
+            If rElement.GetAttribute("success") = "true" Then
+                For Each fNode As XmlElement In rElement.GetElementsByTagName("folder")
+
+                    Dim addnode As Boolean = False
+                    Dim itext As String = fNode.GetAttribute("Name")
+
+                    Dim newNode As TreeNode = sn.Nodes.Add(itext)
+                    ' Tags carry the full path from the library down, so makesamplepath can use
+                    ' the tag directly.
+                    newNode.Tag = sn.Tag + "/" + itext
+                Next
+            Else
+
+            End If
+            rElement = Nothing
+        Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MsgBox("Unable to retrieve folders")
+        Finally
+            ws = Nothing
+        End Try
+    End Sub
+    Private Sub auto1l_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles auto1l.SelectedIndexChanged
+
+        Try
+            If auto1l.Text = "" Then
+                autoadd.Enabled = False
+            Else
+                autoadd.Enabled = True
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    Private Sub auto2l_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles auto2l.SelectedIndexChanged
+
+        Try
+            If auto2l.Text = "" Then
+                autodel.Enabled = False
+            Else
+                autodel.Enabled = True
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    Private Sub autoadd_Click(sender As System.Object, e As System.EventArgs) Handles autoadd.Click
+        ' autoadd is enabled only while auto1l has a selection, so z is expected to be a valid
+        ' index.
+        Dim z As Integer = auto1l.SelectedIndex
+
+        auto2l.Items.Add(auto1l.Items.Item(z))
+        auto1l.Items.RemoveAt(z)
+        makesamplepath()
+    End Sub
+    Private Sub autodel_Click(sender As System.Object, e As System.EventArgs) Handles autodel.Click
+        Dim z As Integer = auto2l.SelectedIndex
+        auto1l.Items.Add(auto2l.Items.Item(z))
+        auto2l.Items.RemoveAt(z)
+        makesamplepath()
+    End Sub
+
+    Private Sub loadcpp_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
+        loadCP()
+    End Sub
+    Private Sub loadCP()
+        validticket()
+        cpli = New TreeView
+        Dim ws As srv
+        Try
+            ws = New srv
+            ws.Url = srvurl
+            Dim rElement As XmlElement = ws.GetPropertySetDefinitions1(irauth, dname, True, False, False)
+            If rElement.GetAttribute("success") = "true" Then
+                Dim rtElement As XmlElement = rElement.ChildNodes(0)
+                For Each fNode As XmlElement In rtElement.ChildNodes
+                    Dim itext As String = fNode.GetAttribute("Caption").ToString()
+                    Dim cpname As String = fNode.GetAttribute("Name").ToString
+                    Dim syt As String = fNode.GetAttribute("SystemUseOnly").ToString
+                    ' Only property sets whose SystemUseOnly is exactly "FALSE" are offered.
+                    If syt = "FALSE" Then
+                        Dim newNode As TreeNode = cpli.Nodes.Add(itext)
+                        newNode.Tag = cpname
+                    End If
+
+                Next
+                rtElement = Nothing
+            Else
+
+            End If
+            rElement = Nothing
+        Catch ex As Exception
+        Finally
+            ws = Nothing
+        End Try
+    End Sub
+    Private Sub loadcpp_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        cpassign.Visible = False
+        pinit.SendToBack()
+        If cpli.Nodes.Count > 0 Then
+
+            Dim newNode2 As ToolStripMenuItem = Nothing
+            ' The first line of the custom property file holds the previously chosen property set
+            ' caption. If none matches, the first set is selected.
+            Dim sstr As String = returnfromtextfile(0)
+            For Each j In cpli.Nodes
+                Dim xc As TreeNode = j
+                Dim newNode As ToolStripMenuItem = CType(cpselec.DropDownItems.Add(xc.Text), ToolStripMenuItem)
+                newNode.Image = cpselec.Image
+                newNode.Tag = xc.Tag
+                AddHandler newNode.Click, AddressOf tsbbClick
+                If newNode.Text = sstr Then
+                    newNode2 = newNode
+                End If
+            Next
+            cpselec.Visible = True
+            If newNode2 Is Nothing Then newNode2 = cpselec.DropDownItems.Item(0)
+            cpselec.Text = newNode2.Text
+            cpselec.Tag = newNode2.Tag
+            ddclick(newNode2)
+        Else
+            MsgBox("Unable to find custom properties for library: " & Environment.NewLine & Environment.NewLine & dname)
+        End If
+        With custompropertypanel
+            .BringToFront()
+            .Dock = DockStyle.Fill
+            .Visible = True
+        End With
+    End Sub
+    Private Sub tsbbClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim clickedItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+        ddclick(clickedItem)
+        cpassign.Visible = False
+    End Sub
+
+    Private Sub ddclick(ByVal dropselecit As ToolStripMenuItem)
+        ' Reselecting the current item returns early and does not reload its fields.
+        If pitem Is dropselecit Then Exit Sub
+        If pitem Is Nothing Then
+        Else
+            pitem.Checked = False
+        End If
+        pitem = dropselecit
+        dropselecit.Checked = True
+        cpselec.Text = dropselecit.Text
+        cpselec.Tag = dropselecit.Tag
+        cpfields.Nodes.Clear()
+        loadFields(dropselecit.Tag)
+    End Sub
+
+    Private Sub loadFields(ByVal pn As String)
+        validticket()
+        Dim ws As srv
+        Try
+            ws = New srv
+            ws.Url = srvurl
+            Dim rElement As XmlElement = ws.GetPropertySetDefinition(irauth, pn)
+            If rElement.GetAttribute("success") = "true" Then
+                ' The second child of the first child holds the field definitions. The string "1"
+                ' is converted to the integer index 1.
+                Dim rtElement As XmlElement = rElement.FirstChild.ChildNodes("1")
+                cpfields.Controls.Clear()
+                ' Any index other than 0 returns the second line of the custom property file. That
+                ' line holds the saved mappings separated by "¬", each in the same
+                ' FieldName%Type%Required%Length^value form as the tags.
+                Dim mapped As String = returnfromtextfile(54)
+                Dim maparray() As String = mapped.Split("¬")
+
+
+                For Each fNode As XmlElement In rtElement.GetElementsByTagName("field")
+                    Dim itext As String = fNode.GetAttribute("Caption").ToString()
+                    Dim cpname As String = fNode.GetAttribute("DataLength").ToString()
+                    Dim fieldname As String = fNode.GetAttribute("FieldName").ToString
+                    Dim cptype As String = fNode.GetAttribute("DataType").ToString()
+                    Dim cpreq As String = fNode.GetAttribute("Required").ToString()
+                    Dim newNode As TreeNode = cpfields.Nodes.Add(itext & " - NA")
+                    With newNode
+                        ' Tag format is FieldName%DataType%required%DataLength^mapping. "NO100NO"
+                        ' marks an unmapped field and is shown as "NA".
+                        .Tag = fieldname & "%" & cptype & "%" & cpreq.ToLower & "%" & cpname.ToString & "^NO100NO"
+                    End With
+                    If maparray.Count > 0 Then
+                        For Each y As String In maparray
+                            Dim imp() As String = y.Split("^")
+                            Dim gu As String = fieldname & "%" & cptype & "%" & cpreq & "%" & cpname.ToString
+                            Dim ft As String = imp(0)
+                            ' Comparison ignores case, so the Required value matches whether or
+                            ' not it was lowercased when saved.
+                            If gu.ToUpper = ft.ToUpper Then
+                                Dim values As String = imp(1)
+                                If values = "NO100NO" Then values = "NA"
+                                newNode.Text = itext & " - " & values
+                                newNode.Tag = fieldname & "%" & cptype & "%" & cpreq & "%" & cpname.ToString & "^" & imp(1)
+                                Exit For
+                            End If
+                        Next
+                    End If
+                Next
+                rtElement = Nothing
+            Else
+                MsgBox("Unable to retrieve Custom Properties.")
+            End If
+            rElement = Nothing
+        Catch ex As Exception
+        Finally
+            ws = Nothing
+        End Try
+    End Sub
+    Private Sub cpfields_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles cpfields.AfterSelect
+        Try
+            cpfdetails.Text = ""
+            assignfield.Enabled = False
+            cpassign.Visible = True
+            Dim scn As TreeNode = cpfields.SelectedNode
+            ' The node text "Caption - value" is reduced to "Caption-value", and index 1 gives the
+            ' mapped field or "NA".
+            Dim cpf As String = returntag(scn.Text, 1, "-")
+            If cpf = "NA" Then
+                assignfield.Enabled = True
+            Else
+                cpflist.SelectedItem = cpf
+            End If
+
+
+
+            Dim valuesarray() As String = returntag(scn.Tag, 0, "^").Split("%")
+            With cpfdetails
+                .Text = "Name: " & valuesarray(0) & Environment.NewLine
+                .Text = .Text & "Type: " & valuesarray(1) & Environment.NewLine
+                .Text = .Text & "Required: " & valuesarray(2) & Environment.NewLine
+                .Text = .Text & "Length: " & valuesarray(3) & Environment.NewLine
+            End With
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+    ''' <summary>
+    ''' 0 returns the first line and any other value returns the second. A missing file gives "NO",
+    ''' and a file with one line gives Nothing for the second.
+    ''' </summary>
+    Private Function returnfromtextfile(ByVal linen As Integer) As String
+        If My.Computer.FileSystem.FileExists(currentcp) Then
+            Dim sr As New StreamReader(currentcp)
+            Dim l1 As String = sr.ReadLine()
+            Dim l2 As String = sr.ReadLine()
+            sr.Close()
+            If linen = 0 Then
+                Return l1
+            Else
+                Return l2
+            End If
+        Else
+            Return "NO"
+        End If
+    End Function
+    ''' <summary>
+    ''' For example "Invoice - NA" with "-" and index 1 gives "NA".
+    ''' </summary>
+    Private Function returntag(ByVal sn As String, ByVal reval As Integer, ByVal splitc As String) As String
+        sn = sn.Replace(" - ", "-")
+        Dim csplit As String() = sn.Split(splitc)
+        Return csplit(reval)
+    End Function
+    Private Sub fieldlist_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+        Try
+            Dim scn As TreeNode = cpfields.SelectedNode
+            Dim cpf As String = returntag(scn.Text, 1, "-")
+            ' Assigning is offered only when the chosen field differs from the current mapping.
+            If cpf = cpflist.Text Then
+                assignfield.Enabled = False
+            Else
+                assignfield.Enabled = True
+            End If
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+End Class
