@@ -140,4 +140,82 @@ Partial Public Class Form1
     Friend WithEvents hideprocess As CheckBox
     Friend WithEvents samplepath As TextBox
 
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+        initwork.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Start-up work: the connections and jobs folders under the user's application data, the
+    ''' wrapper, and the saved connections, handed to RunWorkerCompleted as conlist nodes.
+    ''' </summary>
+    Private Sub initwork_DoWork(sender As Object, e As DoWorkEventArgs) Handles initwork.DoWork
+        Dim appfolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "JalreZo")
+        connectionsfolder = IO.Path.Combine(appfolder, "connections") & IO.Path.DirectorySeparatorChar
+        jobsfolder = IO.Path.Combine(appfolder, "jobs") & IO.Path.DirectorySeparatorChar
+        CreateDirectory(connectionsfolder)
+        CreateDirectory(jobsfolder)
+        wrapper = New Simple3Des("JalreZo")
+        Dim nodes As New List(Of TreeNode)
+        For Each confolder As String In GetDirectories(connectionsfolder)
+            Try
+                Dim xe As XElement = XElement.Load(IO.Path.Combine(confolder, "config.ini"))
+                Dim node As New TreeNode(xe.Element("webserviceurl").Value)
+                node.Tag = confolder & IO.Path.DirectorySeparatorChar
+                nodes.Add(node)
+            Catch ex As Exception
+            End Try
+        Next
+        e.Result = nodes
+    End Sub
+
+    Private Sub initwork_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles initwork.RunWorkerCompleted
+        conlist.Nodes.Clear()
+        conlist.Nodes.AddRange(CType(e.Result, List(Of TreeNode)).ToArray)
+        pinit.SendToBack()
+        psettings.BringToFront()
+        checkcommand.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Logs in with the current connection's config.ini and leaves the ticket in irauth, with
+    ''' srvurl and currentusername set. irauth stays "NO" when there is no connection or the login
+    ''' fails.
+    ''' </summary>
+    Private Sub validticket()
+        irauth = "NO"
+        Try
+            Dim xe As XElement = XElement.Load(currentconnection & "config.ini")
+            irurrl = xe.Element("webserviceurl").Value
+            iruname = xe.Element("username").Value
+            irupass = wrapper.DecryptData(xe.Element("password").Value)
+            srvurl = irurrl
+            If srvurl.EndsWith("/") = True Then srvurl = srvurl & "srv.asmx" Else srvurl = srvurl & "/srv.asmx"
+            Dim ws As New inforouter.srv
+            ws.Url = srvurl
+            Dim rElement As Xml.XmlElement = ws.AuthenticateUser(iruname, irupass)
+            If rElement.GetAttribute("success") = "true" Then
+                irauth = rElement.GetAttribute("ticket")
+                currentusername = iruname
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows on the menu which of the job's settings are saved ("NO" means not): PaleGreen when
+    ''' saved, MistyRose when not. Nothing is offered before a job is known, the other screens
+    ''' only once the connection is saved, and Upload File(s) only with all four saved and a batch.
+    ''' </summary>
+    Private Sub checkoption()
+        Dim settings() As String = {currentconnection, currentpath, currentcp, currentother}
+        Dim buttons() As ToolStripButton = {connectionb, locationb, custompropertyb, othersetb}
+        Dim saved(3) As Boolean
+        For i As Integer = 0 To 3
+            saved(i) = settings(i) <> "" And settings(i) <> "NO"
+            If saved(i) Then buttons(i).BackColor = Color.PaleGreen Else buttons(i).BackColor = Color.MistyRose
+            buttons(i).Enabled = currentjobname <> "" And (i = 0 Or saved(0))
+        Next
+        runbatchb.Enabled = currentjobname <> "" And Not saved.Contains(False) And XMLtoprocess <> ""
+    End Sub
+
 End Class
