@@ -173,7 +173,7 @@ Partial Public Class Form1
         conlist.Nodes.AddRange(CType(e.Result, List(Of TreeNode)).ToArray)
         pinit.SendToBack()
         psettings.BringToFront()
-        checkcommand.RunWorkerAsync()
+        checkcommand.RunWorkerAsync(My.Application.CommandLineArgs)
     End Sub
 
     ''' <summary>
@@ -216,6 +216,153 @@ Partial Public Class Form1
             buttons(i).Enabled = currentjobname <> "" And (i = 0 Or saved(0))
         Next
         runbatchb.Enabled = currentjobname <> "" And Not saved.Contains(False) And XMLtoprocess <> ""
+    End Sub
+
+    Private Sub connectionb_Click(sender As Object, e As EventArgs) Handles connectionb.Click
+        With connectionspanel
+            .BringToFront()
+            .Dock = DockStyle.Fill
+            .Visible = True
+        End With
+    End Sub
+
+    Private Sub addconnection_Click(sender As Object, e As EventArgs) Handles addconnection.Click
+        irurl.Text = ""
+        uname.Text = ""
+        upass.Text = ""
+        ' testconnec adds a node for an enabled irurl.
+        irurl.Enabled = True
+        conlist.SelectedNode = Nothing
+        connectionname.Text = "New connection:"
+    End Sub
+
+    Private Sub conlist_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles conlist.AfterSelect
+        Try
+            Dim xe As XElement = XElement.Load(e.Node.Tag & "config.ini")
+            irurl.Text = xe.Element("webserviceurl").Value
+            uname.Text = xe.Element("username").Value
+            upass.Text = wrapper.DecryptData(xe.Element("password").Value)
+            irurl.Enabled = False
+            connectionname.Text = e.Node.Text
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub removecon_Click(sender As Object, e As EventArgs) Handles removecon.Click
+        Dim node As TreeNode = conlist.SelectedNode
+        If node Is Nothing Then Exit Sub
+        DeleteDirectory(node.Tag, FileIO.DeleteDirectoryOption.DeleteAllContents)
+        conlist.Nodes.Remove(node)
+        If node.Tag = currentconnection Then
+            currentconnection = "NO"
+            checkoption()
+        End If
+    End Sub
+
+    Private Sub connectb_Click(sender As Object, e As EventArgs) Handles connectb.Click
+        testconnec()
+    End Sub
+
+    Private Sub connectionfields_TextChanged(sender As Object, e As EventArgs) Handles irurl.TextChanged, uname.TextChanged, upass.TextChanged
+        connectb.Enabled = irurl.Text <> "" And uname.Text <> "" And upass.Text <> ""
+        errorcon.Text = ""
+    End Sub
+
+    ''' <summary>
+    ''' The capture program starts JalreZo with the path of a command file: the job's name, the
+    ''' batch's name and the path of the batch's XML index. For that job, fields.txt lists the
+    ''' index's field names, once each, in order of first appearance.
+    ''' </summary>
+    Private Sub checkcommand_DoWork(sender As Object, e As DoWorkEventArgs) Handles checkcommand.DoWork
+        If e.Argument.Count > 0 Then KCPcommand = e.Argument(0)
+        kcpcommexistis = KCPcommand <> "" AndAlso FileExists(KCPcommand)
+        If kcpcommexistis = False Then Exit Sub
+        Dim command() As String = IO.File.ReadAllLines(KCPcommand)
+        currentjobname = command(0)
+        XMLtoprocess = command(2)
+        CreateDirectory(jobsfolder & currentjobname)
+        Dim dox As New Xml.XmlDocument
+        dox.Load(XMLtoprocess)
+        Dim fields As New List(Of String)
+        ffilecount = 0
+        For Each el As Xml.XmlElement In dox.GetElementsByTagName("file")
+            ffilecount += 1
+            For Each att As Xml.XmlAttribute In el.Attributes
+                If att.Name <> "Path" And att.Name <> "File" And fields.Contains(att.Name) = False Then fields.Add(att.Name)
+            Next
+        Next
+        IO.File.WriteAllLines(jobsfolder & currentjobname & "\fields.txt", fields)
+        e.Result = command(1)
+    End Sub
+
+    Private Sub checkcommand_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles checkcommand.RunWorkerCompleted
+        If kcpcommexistis Then
+            jobname.Text = currentjobname
+            batchname.Text = e.Result
+            filecount.Text = ffilecount.ToString
+            joblist.Visible = False
+            loadpsettings.RunWorkerAsync()
+        Else
+            jobname.Visible = False
+            batchname.Visible = False
+            filecount.Visible = False
+            For Each job As String In GetDirectories(jobsfolder)
+                AddHandler joblist.DropDownItems.Add(IO.Path.GetFileName(job)).Click, AddressOf joblistitem_Click
+            Next
+            checkoption()
+        End If
+    End Sub
+
+    Private Sub joblistitem_Click(sender As Object, e As EventArgs)
+        If pitemjob IsNot Nothing Then pitemjob.Checked = False
+        pitemjob = sender
+        pitemjob.Checked = True
+        joblist.Text = pitemjob.Text
+        currentjobname = pitemjob.Text
+        loadpsettings.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the current job's saved settings; a missing file leaves its value "NO". With a command
+    ''' file, auto process on (other.txt's seventh line) and all four saved, the upload starts by
+    ''' itself, hidden when hide (its eighth line) is on too.
+    ''' </summary>
+    Private Sub loadpsettings_DoWork(sender As Object, e As DoWorkEventArgs) Handles loadpsettings.DoWork
+        Dim job As String = jobsfolder & currentjobname & "\"
+        currentconnection = "NO"
+        currentpath = "NO"
+        currentcp = "NO"
+        currentother = "NO"
+        If FileExists(job & "connection.txt") Then currentconnection = IO.File.ReadAllLines(job & "connection.txt")(0)
+        If FileExists(job & "location.txt") Then currentpath = IO.File.ReadAllLines(job & "location.txt")(0)
+        If FileExists(job & "customproperty.txt") Then currentcp = job & "customproperty.txt"
+        If FileExists(job & "other.txt") Then currentother = job & "other.txt"
+        xfieldpath = job & "xfield.txt"
+        Dim other() As String = {"", "", "", "", "", "", "", ""}
+        If currentother <> "NO" Then other = IO.File.ReadAllLines(currentother)
+        autorunjob = kcpcommexistis And other(6) = "True" And currentconnection <> "NO" And currentpath <> "NO" And currentcp <> "NO"
+        hideandclose = autorunjob And other(7) = "True"
+    End Sub
+
+    Private Sub loadpsettings_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles loadpsettings.RunWorkerCompleted
+        cpconnection.Text = currentconnection
+        cpconnection.Tag = currentpath
+        Dim customproperty() As String = {custompropertyb.Text, "", ""}
+        If currentcp <> "NO" Then customproperty = IO.File.ReadAllLines(currentcp)
+        custompropertyb.ToolTipText = customproperty(0)
+        cpdomain.Tag = customproperty(2)
+        If currentother <> "NO" Then othersetb.Tag = "OK" Else othersetb.Tag = Nothing
+        For Each node As TreeNode In conlist.Nodes
+            If node.Tag = currentconnection Then conlist.SelectedNode = node
+        Next
+        checkoption()
+        If autorunjob Then
+            If hideandclose Then
+                ShowInTaskbar = False
+                Hide()
+            End If
+            startuploadfiless()
+        End If
     End Sub
 
 End Class

@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
 Imports System.Runtime.ExceptionServices
@@ -91,11 +92,30 @@ Module Program
 
     ''' <summary>Starts the program's main form with the given command-line arguments and waits for its start-up work.</summary>
     Public Function StartProgram(ParamArray args As String()) As Form1
+        Dim application As Object = GetType(Form1).Assembly.GetType("JalreZo.My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(application, New ObjectModel.ReadOnlyCollection(Of String)(args))
         Dim form As New Form1()
         form.Show()
-        WaitFor(Function() Not form.initwork.IsBusy AndAlso Not form.checkcommand.IsBusy)
+        WaitFor(Function() Not form.initwork.IsBusy AndAlso Not form.checkcommand.IsBusy AndAlso Not form.loadpsettings.IsBusy)
         Return form
     End Function
+
+    ''' <summary>Writes a batch with the capture program's stand-in; returns the command file.</summary>
+    Public Function Capture(folder As String, Optional job As String = "Invoices") As String
+        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/capture/capture.py")
+        Process.Start(New ProcessStartInfo("python3", """" & script & """ """ & folder & """ " & job) With {.UseShellExecute = False, .RedirectStandardOutput = True}).WaitForExit()
+        Return Path.Combine(folder, "Batch001.cmd")
+    End Function
+
+    ''' <summary>Writes a job's saved settings files, as the settings screens save them.</summary>
+    Public Sub SaveJob(form As Form1, job As String, connection As String, location As String, Optional other As String = "False| |False|False|True|/tmp|False|False")
+        Dim folder As String = GetField(form, "jobsfolder") & job & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(folder & "connection.txt", connection & vbCrLf)
+        File.WriteAllText(folder & "location.txt", location & vbCrLf)
+        File.WriteAllLines(folder & "customproperty.txt", {"Invoice", "INVNO%NUMBER%true%10^InvoiceNo¬CUSTOMER%CHAR%true%20^Customer¬INVDATE%DATE%false%8^InvoiceDate¬", "Finance", "INVOICE"})
+        File.WriteAllLines(folder & "other.txt", other.Split("|"c))
+    End Sub
 
     Public Function GetField(form As Form1, name As String) As Object
         Return GetType(Form1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
