@@ -311,7 +311,7 @@ Partial Public Class Form1
         End Try
 
     End Sub
-    Private Sub samplepath_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub samplepath_TextChanged(sender As Object, e As System.EventArgs) Handles samplepath.TextChanged
         Try
             Dim locationfile As String = jobsfolder & currentjobname & "\location.txt"
             ' An empty path means no location. A failure to delete the location file, such as when
@@ -453,7 +453,7 @@ Partial Public Class Form1
         makesamplepath()
     End Sub
 
-    Private Sub loadcpp_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub loadcpp_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles loadcpp.DoWork
         loadCP()
     End Sub
     Private Sub loadCP()
@@ -487,7 +487,7 @@ Partial Public Class Form1
             ws = Nothing
         End Try
     End Sub
-    Private Sub loadcpp_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub loadcpp_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles loadcpp.RunWorkerCompleted
         cpassign.Visible = False
         pinit.SendToBack()
         If cpli.Nodes.Count > 0 Then
@@ -655,7 +655,7 @@ Partial Public Class Form1
         Dim csplit As String() = sn.Split(splitc)
         Return csplit(reval)
     End Function
-    Private Sub fieldlist_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub fieldlist_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cpflist.SelectedIndexChanged
         Try
             Dim scn As TreeNode = cpfields.SelectedNode
             Dim cpf As String = returntag(scn.Text, 1, "-")

@@ -89,7 +89,7 @@ Partial Public Class Form1
         End With
     End Sub
 
-    Private Sub movefiles_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub movefiles_CheckedChanged(sender As Object, e As EventArgs) Handles movefiles.CheckedChanged
         Try
             movepanel.Visible = movefiles.Checked
         Catch ex As Exception
@@ -97,11 +97,11 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub folderfind_Click(sender As Object, e As EventArgs)
+    Private Sub folderfind_Click(sender As Object, e As EventArgs) Handles folderfind.Click
         savelocation.Text = selectfolderall()
     End Sub
 
-    Private Sub loglfolder_Click(sender As Object, e As EventArgs)
+    Private Sub loglfolder_Click(sender As Object, e As EventArgs) Handles loglfolder.Click
         loglocation.Text = selectfolderall()
     End Sub
 
@@ -115,7 +115,7 @@ Partial Public Class Form1
         Return selfolder
     End Function
 
-    Private Sub deletefiles_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub deletefiles_CheckedChanged(sender As Object, e As EventArgs) Handles deletefiles.CheckedChanged
         Try
             If deletefiles.Checked = True Then
                 movepanel.Visible = False
@@ -128,7 +128,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub autoprocess_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub autoprocess_CheckedChanged(sender As Object, e As EventArgs) Handles autoprocess.CheckedChanged
         Try
             If autoprocess.Checked = True Then
                 hideprocess.Enabled = True
@@ -143,7 +143,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub savesettings_Click(sender As Object, e As EventArgs)
+    Private Sub savesettings_Click(sender As Object, e As EventArgs) Handles savesettings.Click
         ' Validation runs before the file is opened, so other.txt is only rewritten with existing
         ' folders.
         If movefiles.Checked = True And savelocation.Text = "" Then

@@ -365,4 +365,30 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Sub locationb_Click(sender As Object, e As EventArgs) Handles locationb.Click
+        pstatus.Text = "Loading libraries... Please wait"
+        pinit.BringToFront()
+        geldoma.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' The library is the saved location's first segment. cpflist offers the job's fields and
+    ''' windows_user, which the upload maps to the user's name.
+    ''' </summary>
+    Private Sub custompropertyb_Click(sender As Object, e As EventArgs) Handles custompropertyb.Click
+        dname = currentpath.Split("/")(0)
+        cpdomain.Text = dname
+        cpflist.Items.Clear()
+        cpflist.Items.AddRange(IO.File.ReadAllLines(jobsfolder & currentjobname & "\fields.txt"))
+        cpflist.Items.Add("windows_user")
+        cpselec.DropDownItems.Clear()
+        pstatus.Text = "Loading custom properties... Please wait"
+        pinit.BringToFront()
+        loadcpp.RunWorkerAsync()
+    End Sub
+
+    Private Sub othersetb_Click(sender As Object, e As EventArgs) Handles othersetb.Click
+        loadoptions()
+    End Sub
+
 End Class

@@ -14,6 +14,7 @@ Imports JalreZo
 Module Program
     Private server As Net.HttpListener
     Public ServerUrl As String
+    Public ServerFolder As String
     Public Messages As New List(Of String)
 
     Public Function NewFolder() As String
@@ -32,7 +33,8 @@ Module Program
             probe.Start()
             Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
             probe.Stop()
-            server = InforouterStub.Server.Start(port, NewFolder())
+            ServerFolder = NewFolder()
+            server = InforouterStub.Server.Start(port, ServerFolder)
             ServerUrl = "http://127.0.0.1:" & port & "/inforouter"
             Dim thread As New Thread(AddressOf UiLoop)
             thread.IsBackground = True
@@ -69,7 +71,7 @@ Module Program
             Sub()
                 For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If Not TypeOf dialog Is Form1 Then
-                        Messages.Add(String.Join(" ", dialog.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                        Messages.Add(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog))
                         dialog.Close()
                     End If
                 Next
