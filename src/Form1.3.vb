@@ -350,7 +350,7 @@ Partial Public Class Form1
         Return test
     End Function
 
-    Private Sub upfile_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs)
+    Private Sub upfile_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles upfile.DoWork
         Dim dox As Xml.XmlDocument = New Xml.XmlDocument
         dox.Load(XMLtoprocess)
         ssttup = ""
@@ -558,7 +558,7 @@ Partial Public Class Form1
             Next
             updposs &= " />" & "</propertyset></Propertysets>"
 
-            checkfolderpath(currentffield)
+            If cupload1 <> "NO" Then checkfolderpath(currentffield)
 
             If cupload1 = "CREATED" Then
                 cupload1 = "OK"
@@ -648,7 +648,7 @@ Partial Public Class Form1
                 End If
 
             Else
-                ssttup = cupload1 & " /// FILE NOT UPLOADED *******************"
+                If cupload1 <> "NO" Then ssttup = cupload1 & " /// FILE NOT UPLOADED *******************"
                 reportprogress1 = True
                 upfile.ReportProgress(cctotall)
             End If

@@ -213,7 +213,7 @@ retrychunk:
         el = Nothing
     End Sub
 
-    Private Sub upfile_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub upfile_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles upfile.ProgressChanged
         If cupload1 = "OK" Then
             With successlist
                 .Items.Add("----------------------------------------------------------------------------------------------------------")
@@ -238,19 +238,17 @@ retrychunk:
     End Sub
 
     Private Sub upfile_RunWorkerCompleted(ByVal sender As Object,
-                                      ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+                                      ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles upfile.RunWorkerCompleted
         Dim ctime As String = Date.Today.ToShortTimeString
         ctime = ctime.Replace(":", "")
 
+        ' A short date may contain slashes, which would otherwise be read as folder separators.
         ' Hour and minute are not zero-padded, so 9:05 gives "95". The writers open with append
         ' False, so an existing log with the same name is overwritten.
-        Dim sfilepath As String = uplogfolder & "\" & jobname.Text & "_" & batchname.Text & "_" & Date.Today.ToShortDateString & "_" & Date.Now.Hour.ToString & Date.Now.Minute.ToString _
+        Dim sfilepath As String = uplogfolder & "\" & jobname.Text & "_" & batchname.Text & "_" & Date.Today.ToShortDateString.Replace("/", "") & "_" & Date.Now.Hour.ToString & Date.Now.Minute.ToString _
                          & "_success.txt"
-        Dim efilepath As String = uplogfolder & "\" & jobname.Text & "_" & batchname.Text & "_" & Date.Today.ToShortDateString & "_" & Date.Now.Hour.ToString & Date.Now.Minute.ToString _
+        Dim efilepath As String = uplogfolder & "\" & jobname.Text & "_" & batchname.Text & "_" & Date.Today.ToShortDateString.Replace("/", "") & "_" & Date.Now.Hour.ToString & Date.Now.Minute.ToString _
                          & "_error.txt"
-        ' A short date may contain slashes, which would otherwise be read as folder separators.
-        sfilepath = sfilepath.Replace("/", "")
-        efilepath = efilepath.Replace("/", "")
         Dim swtextfileout As New StreamWriter(sfilepath, False)
 
         ' The footer lines are added before the lists are written, so the log files end with them

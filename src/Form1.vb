@@ -391,4 +391,8 @@ Partial Public Class Form1
         loadoptions()
     End Sub
 
+    Private Sub runbatchb_Click(sender As Object, e As EventArgs) Handles runbatchb.Click
+        startuploadfiless()
+    End Sub
+
 End Class

@@ -110,12 +110,12 @@ Module Program
     End Function
 
     ''' <summary>Writes a job's saved settings files, as the settings screens save them.</summary>
-    Public Sub SaveJob(form As Form1, job As String, connection As String, location As String, Optional other As String = "False| |False|False|True|/tmp|False|False")
+    Public Sub SaveJob(form As Form1, job As String, connection As String, location As String, Optional other As String = "False| |False|False|True|/tmp|False|False", Optional mapping As String = "INVNO%NUMBER%true%10^InvoiceNo¬CUSTOMER%CHAR%true%20^Customer¬INVDATE%DATE%false%8^InvoiceDate¬SCANNEDBY%CHAR%FALSE%40^windows_user¬")
         Dim folder As String = GetField(form, "jobsfolder") & job & Path.DirectorySeparatorChar
         Directory.CreateDirectory(folder)
         File.WriteAllText(folder & "connection.txt", connection & vbCrLf)
         File.WriteAllText(folder & "location.txt", location & vbCrLf)
-        File.WriteAllLines(folder & "customproperty.txt", {"Invoice", "INVNO%NUMBER%true%10^InvoiceNo¬CUSTOMER%CHAR%true%20^Customer¬INVDATE%DATE%false%8^InvoiceDate¬", "Finance", "INVOICE"})
+        File.WriteAllLines(folder & "customproperty.txt", {"Invoice", mapping, "Finance", "INVOICE"})
         File.WriteAllLines(folder & "other.txt", other.Split("|"c))
     End Sub
 
