@@ -140,7 +140,12 @@ Partial Public Class Form1
     Friend WithEvents hideprocess As CheckBox
     Friend WithEvents samplepath As TextBox
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    ''' <summary>
+    ''' Starts the start-up work here rather than in Load, which Mono raises again whenever the
+    ''' window's handle is recreated (as setting ShowInTaskbar does).
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
         initwork.RunWorkerAsync()
     End Sub
 

@@ -74,6 +74,8 @@ Public Module Server
             "</" & method & "Result></" & method & "Response></soap:Body></soap:Envelope>"
         Dim bytes As Byte() = Encoding.UTF8.GetBytes(xml)
         context.Response.ContentType = "text/xml; charset=utf-8"
+        ' Each answer closes its connection, so that no client reuses one that the listener dropped.
+        context.Response.KeepAlive = False
         context.Response.ContentLength64 = bytes.Length
         context.Response.OutputStream.Write(bytes, 0, bytes.Length)
         context.Response.Close()
