@@ -165,7 +165,7 @@ Partial Public Class Form1
             Try
                 Dim xe As XElement = XElement.Load(IO.Path.Combine(confolder, "config.ini"))
                 Dim node As New TreeNode(xe.Element("webserviceurl").Value)
-                node.Tag = confolder & IO.Path.DirectorySeparatorChar
+                node.Tag = confolder & "\"
                 nodes.Add(node)
             Catch ex As Exception
             End Try

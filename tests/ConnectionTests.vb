@@ -51,15 +51,23 @@ Public Class ConnectionTests
     Public Sub ChooseASavedConnectionAndTestIt()
         OnUiThread(
             Sub()
-                Dim folder As String = SaveConnection(StartProgram(), "ben", "ben1")
+                Dim first As Form1 = StartWithJob()
+                Type(first, ServerUrl, "ben", "ben1")
+                first.connectb.PerformClick()
+                Dim folder As String = first.conlist.SelectedNode.Tag
+                File.WriteAllText(GetField(first, "jobsfolder") & "Invoices/location.txt", "Finance/<Customer>/")
+                first.Close()
                 Dim form As Form1 = StartWithJob()
-                form.conlist.SelectedNode = form.conlist.Nodes(0)
+                Assert.Same(form.conlist.Nodes(0), form.conlist.SelectedNode)
                 Assert.Equal({ServerUrl, "ben", "ben1"}, {form.irurl.Text, form.uname.Text, form.upass.Text})
                 Assert.False(form.irurl.Enabled)
                 form.connectb.PerformClick()
                 Assert.Equal("Connection OK", form.errorcon.Text)
                 Assert.Equal(1, form.conlist.Nodes.Count)
                 Assert.Equal(folder, File.ReadAllLines(GetField(form, "jobsfolder") & "Invoices/connection.txt")(0))
+                ' The saved location stays with the connection it was made under.
+                Assert.Equal("Finance/<Customer>/", GetField(form, "currentpath"))
+                Assert.Equal(Drawing.Color.PaleGreen, form.locationb.BackColor)
             End Sub)
     End Sub
 

@@ -133,7 +133,7 @@ Module Program
 
     ''' <summary>Writes a saved connection as the program stores it: config.ini with the encrypted password.</summary>
     Public Function SaveConnection(form As Form1, user As String, password As String) As String
-        Dim folder As String = GetField(form, "connectionsfolder") & "http-127.0.0.1-" & user & Path.DirectorySeparatorChar
+        Dim folder As String = GetField(form, "connectionsfolder") & "http-127.0.0.1-" & user & "\"
         Directory.CreateDirectory(folder)
         Dim wrapper As Simple3Des = GetField(form, "wrapper")
         Dim config As New XElement("settings", New XElement("webserviceurl", ServerUrl), New XElement("username", user), New XElement("password", wrapper.EncryptData(password)))
