@@ -363,7 +363,6 @@ Partial Public Class Form1
         checkoption()
         If autorunjob Then
             If hideandclose Then
-                ShowInTaskbar = False
                 Hide()
             End If
             startuploadfiless()

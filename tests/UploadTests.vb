@@ -94,8 +94,11 @@ Public Class UploadTests
                 ' With errors the hidden window comes back, to show the error list.
                 Dim form As Form1 = StartProgram(PrepareJob(Library() & "/<Customer>/", "False| |False|False|True|" & NewFolder() & "|True|True"))
                 Assert.False(form.Visible)
+                ' Under Mono a recreated handle leaves the child windows garbled.
+                Dim handle As IntPtr = form.Handle
                 WaitFor(Function() Not form.upfile.IsBusy)
                 Assert.True(form.Visible And form.ShowInTaskbar)
+                Assert.Equal(handle, form.Handle)
                 Assert.Equal(2, Statuses(form.errorlist).Length)
 
                 ' Without errors it closes.
