@@ -557,7 +557,7 @@ Partial Public Class Form1
                 ' line holds the saved mappings separated by "¬", each in the same
                 ' FieldName%Type%Required%Length^value form as the tags.
                 Dim mapped As String = returnfromtextfile(54)
-                Dim maparray() As String = mapped.Split("¬")
+                Dim maparray() As String = Split(mapped, "¬")
 
 
                 For Each fNode As XmlElement In rtElement.GetElementsByTagName("field")
@@ -605,8 +605,7 @@ Partial Public Class Form1
             assignfield.Enabled = False
             cpassign.Visible = True
             Dim scn As TreeNode = cpfields.SelectedNode
-            ' The node text "Caption - value" is reduced to "Caption-value", and index 1 gives the
-            ' mapped field or "NA".
+            ' The node text is "Caption - value", and index 1 gives the mapped field or "NA".
             Dim cpf As String = returntag(scn.Text, 1, "-")
             If cpf = "NA" Then
                 assignfield.Enabled = True
@@ -651,6 +650,8 @@ Partial Public Class Form1
     ''' For example "Invoice - NA" with "-" and index 1 gives "NA".
     ''' </summary>
     Private Function returntag(ByVal sn As String, ByVal reval As Integer, ByVal splitc As String) As String
+        ' A caption may hold "-" itself, so node text splits on " - " alone.
+        If splitc = "-" Then Return Split(sn, " - ")(reval)
         sn = sn.Replace(" - ", "-")
         Dim csplit As String() = sn.Split(splitc)
         Return csplit(reval)

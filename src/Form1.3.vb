@@ -276,11 +276,11 @@ Partial Public Class Form1
 
         uppropname = custompp.ReadLine()
         uppropname = custompp.ReadLine()
-        uppropname = uppropname.ToUpper
+        uppropname = UCase(uppropname)
         custompp.Close()
 
         ' A trailing ¬ leaves an empty last entry, which is skipped here.
-        Dim arfields As String() = custompp1.Split("¬")
+        Dim arfields As String() = Split(custompp1, "¬")
         For Each arfi As String In arfields
             If arfi <> "" Then
                 Dim vlt1 As String = returntag(arfi, 0, "%")
@@ -483,8 +483,9 @@ Partial Public Class Form1
                 If blotoof1a2 = "windows_user" Then
                     gotatt = Environment.UserName
                 End If
-                ' An empty attribute skips the property entirely, so it is left out of the row.
-                If gotatt = "" Then
+                ' An empty attribute skips a property that is not required, so it is left out of the
+                ' row. A required one goes on to the checks below and fails.
+                If gotatt = "" And blotoof1b.ToLower <> "true" Then
                     valield = True
                 End If
                 If valield = False Then
@@ -532,6 +533,7 @@ Partial Public Class Form1
                         ' The length limit is checked before escaping, so escaping can make the
                         ' stored text longer than the limit.
                         If gotatt.Length > blotoof1a1 Then
+                            nofail = False
                             cupload1 = "NO"
                             ssttup = "**** " & blotoof1a2 & ": " & gotatt & "  - invalid String Size. Max: " & blotoof1a1.ToString & " Chars. /// FILE NOT UPLOADED *******************"
                         Else

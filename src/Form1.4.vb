@@ -46,10 +46,10 @@ Partial Public Class Form1
                                 ' The server may grant a chunk size other than the 500000 asked
                                 ' for. Every read and the last-chunk test use the granted size.
                                 chunksize = Integer.Parse(elh.GetAttribute("ChunkSize"))
-                                Dim bfs As New FileStream(localpath, FileMode.Open, FileAccess.ReadWrite)
+                                Dim bfs As New FileStream(localpath, FileMode.Open, FileAccess.Read)
                                 Dim br As New BinaryReader(bfs)
-                                Dim bytesread As Integer = 0
-                                Dim filelength As Integer = CInt(bfs.Length)
+                                Dim bytesread As Long = 0
+                                Dim filelength As Long = bfs.Length
                                 Dim localcrc As Long = 0
                                 Dim returnedcrc As Long = 0
                                 Dim chunkcrc As Integer = 0
@@ -108,6 +108,9 @@ retrychunk:
                                 crc = Nothing
                                 br = Nothing
                                 bfs = Nothing
+                                ' Only an upload whose last chunk went through with a matching
+                                ' checksum is committed. Otherwise cupload1 keeps the reason.
+                                If cupload1 <> "OK" Then Exit Try
                                 elu = uploadservice.UploadDocumentWithHandler(irauth, irpath, uplhandler)
                                 If elu.Attributes("success").Value.ToUpperInvariant = "TRUE" Then
                                     cupload1 = "OK"

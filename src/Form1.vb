@@ -355,7 +355,7 @@ Partial Public Class Form1
         Dim customproperty() As String = {custompropertyb.Text, "", ""}
         If currentcp <> "NO" Then customproperty = IO.File.ReadAllLines(currentcp)
         custompropertyb.ToolTipText = customproperty(0)
-        cpdomain.Tag = customproperty(2)
+        cpdomain.Tag = customproperty.ElementAtOrDefault(2)
         If currentother <> "NO" Then othersetb.Tag = "OK" Else othersetb.Tag = Nothing
         For Each node As TreeNode In conlist.Nodes
             If node.Tag = currentconnection Then conlist.SelectedNode = node

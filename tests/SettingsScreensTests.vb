@@ -97,6 +97,14 @@ Public Class SettingsScreensTests
                 OpenCustomProperty(form)
                 Assert.Equal("Invoice Number - InvoiceNo", form.cpfields.Nodes(0).Text)
                 Assert.Equal("Customer - NA", form.cpfields.Nodes(2).Text)
+
+                ' A saved file that holds only the property set's name lists its fields unmapped.
+                File.WriteAllLines(GetField(form, "jobsfolder") & "Invoices/customproperty.txt", {"Invoice"})
+                form.Close()
+                form = StartProgram(Capture(NewFolder()))
+                Assert.NotNull(form.conlist.SelectedNode)
+                OpenCustomProperty(form)
+                Assert.Equal("Invoice Number - NA", form.cpfields.Nodes(0).Text)
             End Sub)
     End Sub
 

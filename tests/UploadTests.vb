@@ -48,7 +48,11 @@ Public Class UploadTests
                 Dim command As String = PrepareJob(folder & "/<Customer>/<InvoiceDate¬YYYY>/", "False| |False|False|True|" & logs & "|False|False")
                 Dim batch As String = Path.GetDirectoryName(command)
                 Dim originals = {"invoice1.pdf", "invoice2.pdf"}.Select(Function(f) File.ReadAllBytes(Path.Combine(batch, f))).ToArray()
-                Dim form As Form1 = RunBatch(command)
+                Dim form As Form1
+                ' invoice2, over 2 MiB, is read meanwhile by another program.
+                Using reader As New FileStream(Path.Combine(batch, "invoice2.pdf"), FileMode.Open, FileAccess.Read, FileShare.Read)
+                    form = RunBatch(command)
+                End Using
 
                 Assert.Equal({"Status: Upload Complete and Custom Property Saved", "Status: Upload Complete and Custom Property Saved"}, Statuses(form.successlist))
                 Assert.Equal(originals(0), File.ReadAllBytes(OnServer(folder & "/Acme Ltd/2021/invoice1.pdf")))
@@ -57,7 +61,7 @@ Public Class UploadTests
                 Assert.Equal({"1001", "Acme Ltd", "2021-03-15 00:00:00", Environment.UserName}, {"INVNO", "CUSTOMER", "INVDATE", "SCANNEDBY"}.Select(Function(a) row.Attribute(a).Value))
 
                 Assert.Equal({"Status: **** InvoiceNo: 10O3  - only numbers allowed.  /// FILE NOT UPLOADED *******************",
-                              "Status: CP: Required field missing: CUSTOMER /// FILE NOT UPLOADED *******************"}, Statuses(form.errorlist))
+                              "Status: **** Customer:   - Required Field.  /// FILE NOT UPLOADED *******************"}, Statuses(form.errorlist))
                 Assert.False(File.Exists(OnServer(folder & "/Acme Ltd/2021/invoice3.pdf")))
                 Assert.False(File.Exists(OnServer(folder & "/2022/invoice4.pdf")))
 
@@ -68,6 +72,12 @@ Public Class UploadTests
                 Assert.Equal(form.successlist.Items.Cast(Of String), File.ReadAllLines(logFiles(1)))
                 Assert.Equal({"invoice3.pdf", "invoice4.pdf"}, Directory.GetFiles(batch).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
                 Assert.False(form.menustrip.Visible)
+
+                ' A saved mapping file that holds only the property set's name: the row is refused.
+                command = PrepareJob(folder & "/", "False| |False|False|True|" & NewFolder() & "|False|False")
+                File.WriteAllLines(GetField(form, "jobsfolder") & "Invoices/customproperty.txt", {"Invoice"})
+                form = RunBatch(command)
+                Assert.Equal("Status: CP: Property set not found:  /// FILE NOT UPLOADED *******************", Statuses(form.errorlist).Distinct().Single())
             End Sub)
     End Sub
 
@@ -77,13 +87,18 @@ Public Class UploadTests
             Sub()
                 Dim saved As String = NewFolder()
                 Dim folder As String = Library()
-                Dim command As String = PrepareJob(folder & "/<Customer>/", "True|" & saved & "|True|True|False|" & NewFolder() & "|False|False")
-                RunBatch(command)
+                ' Customer is required on the server but not in this saved mapping.
+                Dim command As String = PrepareJob(folder & "/<Customer>/", "True|" & saved & "|True|True|False|" & NewFolder() & "|False|False",
+                                                   "INVNO%NUMBER%true%10^InvoiceNo¬CUSTOMER%CHAR%false%20^Customer¬")
+                Dim form As Form1 = RunBatch(command)
                 Dim moved As String = Path.Combine(saved, folder, "Acme Ltd")
                 Assert.True(File.Exists(Path.Combine(moved, "invoice1.pdf")))
                 Assert.StartsWith("<irdoc description=""JalreZo Document"" updateinstructions=""""><Propertysets><propertyset Name=""INVOICE""><propertyrow INVNO=""1001""", File.ReadAllText(Path.Combine(moved, "~invoice1.pdf")))
                 Assert.True(File.Exists(command))
                 Assert.False(File.Exists(Path.Combine(Path.GetDirectoryName(command), "invoice1.pdf")))
+                ' The server refuses invoice4's row, so the document is deleted again.
+                Assert.Equal("Status: CP: Required field missing: CUSTOMER /// FILE NOT UPLOADED *******************", Statuses(form.errorlist)(1))
+                Assert.False(File.Exists(OnServer(folder & "/invoice4.pdf")))
             End Sub)
     End Sub
 
