@@ -48,7 +48,7 @@ Partial Class Form1
     Friend WithEvents filecount As System.Windows.Forms.ToolStripLabel
     Friend WithEvents otherpanel As System.Windows.Forms.Panel
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents geldoma As System.ComponentModel.BackgroundWorker
+    Friend WithEvents getlibraries As System.ComponentModel.BackgroundWorker
     Friend WithEvents ppanel3 As System.Windows.Forms.Panel
     Friend WithEvents ToolStrip12 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripLabel6 As System.Windows.Forms.ToolStripLabel

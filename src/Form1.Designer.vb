@@ -120,7 +120,7 @@ Partial Class Form1
         Me.joblist = New System.Windows.Forms.ToolStripDropDownButton()
         Me.checkcommand = New System.ComponentModel.BackgroundWorker()
         Me.loadpsettings = New System.ComponentModel.BackgroundWorker()
-        Me.geldoma = New System.ComponentModel.BackgroundWorker()
+        Me.getlibraries = New System.ComponentModel.BackgroundWorker()
         Me.loadcpp = New System.ComponentModel.BackgroundWorker()
         Me.selectfolder = New System.Windows.Forms.FolderBrowserDialog()
         Me.upfile = New System.ComponentModel.BackgroundWorker()

@@ -7,30 +7,30 @@ Partial Public Class Form1
 
     Private Sub assignfield_Click(sender As Object, e As EventArgs) Handles assignfield.Click
         assignfield.Enabled = False
-        Dim crnode As TreeNode = cpfields.SelectedNode
+        Dim fieldnode As TreeNode = cpfields.SelectedNode
         ' The node text is "label - property" and the tag is "definition^property". Only the part
         ' before the first separator is kept.
-        Dim vlt1 As String = returntag(crnode.Text, 0, "-")
-        crnode.Text = vlt1 & " - " & cpflist.Text
+        Dim fieldcaption As String = returntag(fieldnode.Text, 0, "-")
+        fieldnode.Text = fieldcaption & " - " & cpflist.Text
 
-        Dim vlt11 As String = returntag(crnode.Tag, 0, "^")
-        crnode.Tag = vlt11 & "^" & cpflist.Text
+        Dim fielddefinition As String = returntag(fieldnode.Tag, 0, "^")
+        fieldnode.Tag = fielddefinition & "^" & cpflist.Text
 
         ' jobsfolder must end with a path separator.
-        Dim xpat As String = jobsfolder & currentjobname & "\"
+        Dim jobfolderpath As String = jobsfolder & currentjobname & "\"
         ' The whole file is rewritten from all nodes on every assignment.
-        Dim cpf As StreamWriter = New StreamWriter(xpat & "customproperty.txt", False)
-        cpf.WriteLine(cpselec.Text)
+        Dim mappingwriter As StreamWriter = New StreamWriter(jobfolderpath & "customproperty.txt", False)
+        mappingwriter.WriteLine(cpselec.Text)
 
-        Dim ssstt As String = ""
+        Dim mappingline As String = ""
         For Each child As TreeNode In cpfields.Nodes
-            ssstt = ssstt + child.Tag + "¬"
+            mappingline = mappingline + child.Tag + "¬"
         Next
-        cpf.WriteLine(ssstt)
-        cpf.WriteLine(cpdomain.Text)
-        cpf.WriteLine(cpselec.Tag)
-        cpf.Close()
-        currentcp = xpat & "customproperty.txt"
+        mappingwriter.WriteLine(mappingline)
+        mappingwriter.WriteLine(cpdomain.Text)
+        mappingwriter.WriteLine(cpselec.Tag)
+        mappingwriter.Close()
+        currentcp = jobfolderpath & "customproperty.txt"
         custompropertyb.ToolTipText = cpselec.Text
 
         cpdomain.Tag = cpdomain.Text
@@ -55,16 +55,16 @@ Partial Public Class Form1
         clearsettings()
         ' "NO" means the job has no other.txt. New jobs then default to deleting files.
         If currentother <> "NO" Then
-            Dim optionbuff As StreamReader = New StreamReader(currentother)
-            Dim movv As String = optionbuff.ReadLine
-            Dim saveloc As String = optionbuff.ReadLine
-            Dim keepfp As String = optionbuff.ReadLine
-            Dim saveindexr As String = optionbuff.ReadLine
-            Dim deleter As String = optionbuff.ReadLine
-            Dim blogloc As String = optionbuff.ReadLine
-            Dim autoproc As String = optionbuff.ReadLine
-            Dim hideproc As String = optionbuff.ReadLine
-            optionbuff.Close()
+            Dim optionsreader As StreamReader = New StreamReader(currentother)
+            Dim movv As String = optionsreader.ReadLine
+            Dim saveloc As String = optionsreader.ReadLine
+            Dim keepfp As String = optionsreader.ReadLine
+            Dim saveindexr As String = optionsreader.ReadLine
+            Dim deleter As String = optionsreader.ReadLine
+            Dim blogloc As String = optionsreader.ReadLine
+            Dim autoproc As String = optionsreader.ReadLine
+            Dim hideproc As String = optionsreader.ReadLine
+            optionsreader.Close()
 
             ' The stored "True"/"False" text converts implicitly. Any other content in these lines
             ' throws.
@@ -106,13 +106,11 @@ Partial Public Class Form1
     End Sub
 
     Private Function selectfolderall() As String
-        Dim selfolder As String = ""
         ' Clearing first makes a cancelled dialog return "".
         selectfolder.SelectedPath = ""
 
         selectfolder.ShowDialog()
-        selfolder = selectfolder.SelectedPath
-        Return selfolder
+        Return selectfolder.SelectedPath
     End Function
 
     Private Sub deletefiles_CheckedChanged(sender As Object, e As EventArgs) Handles deletefiles.CheckedChanged
@@ -200,46 +198,46 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Function convertstringpath(ByVal aa445 As String) As String
+    Private Function convertstringpath(ByVal pathtext As String) As String
         ' "&amp;" is replaced before "&" so it becomes "and" rather than "andamp;".
-        aa445 = aa445.Replace("&amp;", "and")
+        pathtext = pathtext.Replace("&amp;", "and")
 
-        aa445 = aa445.Replace("&", "and")
-        aa445 = aa445.Replace("""", "")
-        aa445 = aa445.Replace("!", "")
-        aa445 = aa445.Replace("`", "")
-        aa445 = aa445.Replace("`", "")
+        pathtext = pathtext.Replace("&", "and")
+        pathtext = pathtext.Replace("""", "")
+        pathtext = pathtext.Replace("!", "")
+        pathtext = pathtext.Replace("`", "")
 
-        aa445 = aa445.Replace("|", "")
-        aa445 = aa445.Replace("\", "")
-        aa445 = aa445.Replace("£", "")
-        aa445 = aa445.Replace("%", "")
-        aa445 = aa445.Replace("^", "")
-        aa445 = aa445.Replace("*", "")
-        aa445 = aa445.Replace("(", "")
-        aa445 = aa445.Replace(")", "")
-        aa445 = aa445.Replace("=", "")
-        aa445 = aa445.Replace("+", "")
-        aa445 = aa445.Replace("?", "")
-        aa445 = aa445.Replace("{", "")
-        aa445 = aa445.Replace("}", "")
-        aa445 = aa445.Replace("[", "")
-        aa445 = aa445.Replace("]", "")
-        aa445 = aa445.Replace("@", "")
-        aa445 = aa445.Replace("#", "")
-        aa445 = aa445.Replace("~", "")
-        aa445 = aa445.Replace(":", "")
-        aa445 = aa445.Replace(";", "")
-        aa445 = aa445.Replace(",", "")
 
-        Return aa445
+        pathtext = pathtext.Replace("|", "")
+        pathtext = pathtext.Replace("\", "")
+        pathtext = pathtext.Replace("£", "")
+        pathtext = pathtext.Replace("%", "")
+        pathtext = pathtext.Replace("^", "")
+        pathtext = pathtext.Replace("*", "")
+        pathtext = pathtext.Replace("(", "")
+        pathtext = pathtext.Replace(")", "")
+        pathtext = pathtext.Replace("=", "")
+        pathtext = pathtext.Replace("+", "")
+        pathtext = pathtext.Replace("?", "")
+        pathtext = pathtext.Replace("{", "")
+        pathtext = pathtext.Replace("}", "")
+        pathtext = pathtext.Replace("[", "")
+        pathtext = pathtext.Replace("]", "")
+        pathtext = pathtext.Replace("@", "")
+        pathtext = pathtext.Replace("#", "")
+        pathtext = pathtext.Replace("~", "")
+        pathtext = pathtext.Replace(":", "")
+        pathtext = pathtext.Replace(";", "")
+        pathtext = pathtext.Replace(",", "")
+
+        Return pathtext
     End Function
 
-    Private Sub startuploadfiless()
+    Private Sub startuploadfiles()
         ' Reset before validticket so the previous run's ticket is not reused.
         irauth = "NO"
         validticket()
-        uploaderrortrue = False
+        uploadfailed = False
         connectionb.Visible = False
         locationb.Visible = False
         custompropertyb.Visible = False
@@ -267,67 +265,68 @@ Partial Public Class Form1
         End With
 
         affields = New ListBox
-        cpsett = New TreeView
+        propertymappings = New TreeView
 
         Dim customprpath As String = jobsfolder & currentjobname & "\customproperty.txt"
-        Dim custompp As StreamReader = New StreamReader(customprpath)
-        uppropname = custompp.ReadLine
-        Dim custompp1 As String = custompp.ReadLine
+        Dim mappingreader As StreamReader = New StreamReader(customprpath)
+        ' The first and third lines, the property set's caption and the library, are skipped.
+        mappingreader.ReadLine()
+        Dim mappingline As String = mappingreader.ReadLine
 
-        uppropname = custompp.ReadLine()
-        uppropname = custompp.ReadLine()
-        uppropname = UCase(uppropname)
-        custompp.Close()
+        mappingreader.ReadLine()
+        uploadpropertyset = UCase(mappingreader.ReadLine())
+        mappingreader.Close()
 
         ' A trailing ¬ leaves an empty last entry, which is skipped here.
-        Dim arfields As String() = Split(custompp1, "¬")
-        For Each arfi As String In arfields
-            If arfi <> "" Then
-                Dim vlt1 As String = returntag(arfi, 0, "%")
-                Dim prron As TreeNode = cpsett.Nodes.Add(vlt1)
-                prron.Tag = arfi
+        Dim mappingentries As String() = Split(mappingline, "¬")
+        For Each mappingentry As String In mappingentries
+            If mappingentry <> "" Then
+                Dim columnname As String = returntag(mappingentry, 0, "%")
+                Dim mappingnode As TreeNode = propertymappings.Nodes.Add(columnname)
+                mappingnode.Tag = mappingentry
             End If
         Next
         Dim locationpath As String = jobsfolder & currentjobname & "\location.txt"
-        Dim locationbuff As StreamReader = New StreamReader(locationpath)
-        irpp111a = locationbuff.ReadLine()
-        locationbuff.Close()
+        Dim locationreader As StreamReader = New StreamReader(locationpath)
+        uploadlocation = locationreader.ReadLine()
+        locationreader.Close()
 
-        Dim otherbuff As StreamReader = New StreamReader(jobsfolder & currentjobname & "\other.txt")
+        Dim optionsreader As StreamReader = New StreamReader(jobsfolder & currentjobname & "\other.txt")
         ' other.txt has eight lines, in the order written by savesettings_Click. A move flag of
         ' "False" forces upsavefiles to "False", which means delete.
-        custompp1 = otherbuff.ReadLine
-        upsavefiles = otherbuff.ReadLine
-        If custompp1 = "False" Then
+        Dim moveflag As String = optionsreader.ReadLine
+        upsavefiles = optionsreader.ReadLine
+        If moveflag = "False" Then
             upsavefiles = "False"
         End If
-        upkeeppath = otherbuff.ReadLine
-        upsaveindex = otherbuff.ReadLine
+        upkeeppath = optionsreader.ReadLine
+        upsaveindex = optionsreader.ReadLine
         ' This first read discards the delete flag. The second read gets the log folder.
-        uplogfolder = otherbuff.ReadLine
-        uplogfolder = otherbuff.ReadLine
-        otherbuff.Close()
+        optionsreader.ReadLine()
+        uplogfolder = optionsreader.ReadLine
+        optionsreader.Close()
+
 
         ' Before this point xfieldpath is the path of a file, and its first line becomes the path.
         ' "NO" turns the "x" rule off.
         If My.Computer.FileSystem.FileExists(xfieldpath) = True Then
-            Dim xfield As StreamReader = New StreamReader(xfieldpath)
-            xfieldpath = xfield.ReadLine
-            xfield.Close()
+            Dim xfieldreader As StreamReader = New StreamReader(xfieldpath)
+            xfieldpath = xfieldreader.ReadLine
+            xfieldreader.Close()
 
             ' Today's date is zero-padded, so month 3 day 5 gives "<year>_03_05".
             If xfieldpath.Contains("YYYY_MM_DD") Then
-                Dim blotoo As Integer = Date.Today.Day
-                Dim blootoo As String = blotoo.ToString
-                If blotoo < 10 Then
-                    blootoo = "0" & blotoo.ToString
+                Dim currentday As Integer = Date.Today.Day
+                Dim daytext As String = currentday.ToString
+                If currentday < 10 Then
+                    daytext = "0" & currentday.ToString
                 End If
-                Dim blotoo1 As Integer = Date.Today.Month
-                Dim blootoo1 As String = blotoo1.ToString
-                If blotoo1 < 10 Then
-                    blootoo1 = "0" & blotoo1.ToString
+                Dim currentmonth As Integer = Date.Today.Month
+                Dim monthtext As String = currentmonth.ToString
+                If currentmonth < 10 Then
+                    monthtext = "0" & currentmonth.ToString
                 End If
-                xfieldpath = xfieldpath.Replace("YYYY_MM_DD", Date.Today.Year.ToString & "_" & blootoo1 & "_" & blootoo)
+                xfieldpath = xfieldpath.Replace("YYYY_MM_DD", Date.Today.Year.ToString & "_" & monthtext & "_" & daytext)
 
             End If
         Else
@@ -338,258 +337,248 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Function convertString(test As String) As String
+    Private Function convertString(xmltext As String) As String
         ' "&" is escaped first so the entities added after it are not escaped twice.
-        test = test.Replace("&", "&amp;")
-        test = test.Replace("'", "&apos;")
-        test = test.Replace("<", "&lt;")
-        test = test.Replace(">", "&gt;")
-        test = test.Replace("""", "&quot;")
-        test = test.Replace("£", "&#163;")
-        test = test.Replace("°", "&#x00B0;")
-        Return test
+        xmltext = xmltext.Replace("&", "&amp;")
+        xmltext = xmltext.Replace("'", "&apos;")
+        xmltext = xmltext.Replace("<", "&lt;")
+        xmltext = xmltext.Replace(">", "&gt;")
+        xmltext = xmltext.Replace("""", "&quot;")
+        xmltext = xmltext.Replace("£", "&#163;")
+        xmltext = xmltext.Replace("°", "&#x00B0;")
+        Return xmltext
     End Function
 
     Private Sub upfile_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles upfile.DoWork
         Dim dox As Xml.XmlDocument = New Xml.XmlDocument
         dox.Load(XMLtoprocess)
-        ssttup = ""
+        uploadmessage = ""
         For Each el As Xml.XmlElement In dox.GetElementsByTagName("file")
 
-            ' The worker spins here while reportprogress1 is True. Each file sets it True just
+            ' The worker spins here while reportingprogress is True. Each file sets it True just
             ' before ReportProgress, so the next file starts only once something clears the flag.
-            Do Until reportprogress1 = False
-                Dim blt1 As String = ""
+            Do Until reportingprogress = False
             Loop
 
             'Check if files exist and sort field paths
-            cctotall += 1
-            Dim currentcp1 As String = el.GetAttribute("Path")
-            Dim currentfilenameup As String = el.GetAttribute("File")
-            Dim currentffield As String = ""
-            Dim ifieldtag As String = ""
-            Dim writebuffield As Boolean = False
-            Dim ssvtt As Integer = 0
+            uploadcount += 1
+            Dim localfile As String = el.GetAttribute("Path")
+            Dim filename As String = el.GetAttribute("File")
+            Dim destinationfolder As String = ""
+            Dim fieldtag As String = ""
+            Dim infieldtag As Boolean = False
 
             ' Builds the destination folder from the location template. Text between < and > names
             ' an attribute of the file element, and everything else is copied literally. An
             ' optional "¬MODE" suffix reformats a date attribute. For example
             ' "<Client>/<Scanned¬YYYY>/" with Client="Acme" and Scanned="2021-03-15" gives
             ' "Acme/2021/".
-            For Each is123 As Char In irpp111a
-                ssvtt += 1
-                If is123 = "<" Then
-                    writebuffield = True
-                    ifieldtag = ""
-                ElseIf is123 = ">" Then
-                    writebuffield = False
+            For Each c As Char In uploadlocation
+                If c = "<" Then
+                    infieldtag = True
+                    fieldtag = ""
+                ElseIf c = ">" Then
+                    infieldtag = False
                 End If
-                If writebuffield = True Then
-                    If is123 <> "<" Then
-                        ifieldtag &= is123
+                If infieldtag = True Then
+                    If c <> "<" Then
+                        fieldtag &= c
                     End If
                 Else
-                    If is123 = ">" Then
+                    If c = ">" Then
                         'we have tag
-                        Dim modeeee As String = "NO"
-                        If ifieldtag.Contains("¬") Then
-                            modeeee = ifieldtag.Split("¬")(1)
-                            ifieldtag = ifieldtag.Split("¬")(0)
+                        Dim datemode As String = "NO"
+                        If fieldtag.Contains("¬") Then
+                            datemode = fieldtag.Split("¬")(1)
+                            fieldtag = fieldtag.Split("¬")(0)
                         End If
-                        Dim gotatt As String = el.GetAttribute(ifieldtag)
-                        If modeeee <> "NO" Then
-                            Dim dd9 As Date = Nothing
+                        Dim fieldvalue As String = el.GetAttribute(fieldtag)
+                        If datemode <> "NO" Then
+                            Dim datevalue As Date = Nothing
                             Try
                                 ' If the attribute does not convert to a date, the tag contributes
                                 ' nothing, so that path segment comes out empty.
-                                dd9 = gotatt
+                                datevalue = fieldvalue
                             Catch ex As Exception
-                                modeeee = "NO"
-                                gotatt = ""
+                                datemode = "NO"
+                                fieldvalue = ""
                             End Try
 
-                            If modeeee = "YYYY" Then
-                                gotatt = dd9.Year.ToString
+                            If datemode = "YYYY" Then
+                                fieldvalue = datevalue.Year.ToString
                             End If
-                            If modeeee = "MM" Then
-                                Dim blotoo1 As String = dd9.Month.ToString
-                                If dd9.Month < 10 Then
-                                    blotoo1 = "0" & dd9.Month.ToString
+                            If datemode = "MM" Then
+                                Dim monthtext As String = datevalue.Month.ToString
+                                If datevalue.Month < 10 Then
+                                    monthtext = "0" & datevalue.Month.ToString
                                 End If
-                                gotatt = blotoo1
+                                fieldvalue = monthtext
 
                             End If
-                            If modeeee = "NN" Then
-                                Dim blotoo1 As Integer = dd9.Month
+                            If datemode = "NN" Then
                                 ' The month name comes from the current culture.
-                                Dim blootoo1 As String = MonthName(blotoo1)
-                                gotatt = blootoo1
+                                fieldvalue = MonthName(datevalue.Month)
 
                             End If
-                            If modeeee = "DD" Then
-                                Dim blotoo1 As String = dd9.Day.ToString
-                                If dd9.Day < 10 Then
-                                    blotoo1 = "0" & dd9.Day.ToString
+                            If datemode = "DD" Then
+                                Dim daytext As String = datevalue.Day.ToString
+                                If datevalue.Day < 10 Then
+                                    daytext = "0" & datevalue.Day.ToString
                                 End If
-                                gotatt = blotoo1
+                                fieldvalue = daytext
+
                             End If
 
                         End If
-                        If gotatt <> "" Then
-                            currentffield &= gotatt
+                        If fieldvalue <> "" Then
+                            destinationfolder &= fieldvalue
                         End If
                     Else
-                        currentffield &= is123
+                        destinationfolder &= c
                     End If
                 End If
             Next
 
             ' Spaces next to slashes are removed so folder names do not start or end with a space.
-            currentffield = currentffield.Replace(" /", "/")
-            currentffield = currentffield.Replace("/ ", "/")
+            destinationfolder = destinationfolder.Replace(" /", "/")
+            destinationfolder = destinationfolder.Replace("/ ", "/")
 
-            If currentffield.EndsWith("/") = False Then
-                currentffield &= "/"
+            If destinationfolder.EndsWith("/") = False Then
+                destinationfolder &= "/"
 
             End If
             ' This strips backslashes but leaves "/", so folder levels in the template must be
             ' written with "/".
-            currentffield = convertstringpath(currentffield)
+            destinationfolder = convertstringpath(destinationfolder)
 
-            ccffup = currentcp1
-            ccppup = currentffield
+            uploadlocalfile = localfile
+            uploaddestination = destinationfolder
 
             ' This is reset for every file so an earlier file's "OK" cannot carry over. Only "OK"
             ' or "CREATED" after checkfolderpath leads to an upload.
-            cupload1 = "AA"
+            uploadstatus = "AA"
 
-            Dim updposs As String = "<Propertysets><propertyset Name=" & Chr(34) & uppropname & Chr(34) & "><propertyrow"
+            Dim propertyrowxml As String = "<Propertysets><propertyset Name=" & Chr(34) & uploadpropertyset & Chr(34) & "><propertyrow"
 
-            For Each nodeout As TreeNode In cpsett.Nodes
+            For Each mappingnode As TreeNode In propertymappings.Nodes
                 ' The tag is "definition^indexfield". The definition's %-segments are 0 the
                 ' property column name, 1 the type (NUMBER, DATE or CHAR), 2 the required flag and
                 ' 3 the maximum length. Segment 3 must convert to an integer.
-                Dim blotoof0a As String = returntag(nodeout.Tag, 0, "^")
-                Dim blotoof1b As String = returntag(blotoof0a, 2, "%")
-                Dim blotoof1d1 As String = returntag(blotoof0a, 0, "%")
-                Dim blotoof1x As String = returntag(blotoof0a, 1, "%")
+                Dim fielddefinition As String = returntag(mappingnode.Tag, 0, "^")
+                Dim requiredflag As String = returntag(fielddefinition, 2, "%")
+                Dim columnname As String = returntag(fielddefinition, 0, "%")
+                Dim datatype As String = returntag(fielddefinition, 1, "%")
 
-                Dim blotoof1a1 As Integer = returntag(blotoof0a, 3, "%")
+                Dim maxlength As Integer = returntag(fielddefinition, 3, "%")
 
-                Dim blotoof1a2 As String = returntag(nodeout.Tag, 1, "^")
-                Dim valield As Boolean = False
-                Dim gotatt As String = el.GetAttribute(blotoof1a2)
+                Dim indexfieldname As String = returntag(mappingnode.Tag, 1, "^")
+                Dim skipproperty As Boolean = False
+                Dim fieldvalue As String = el.GetAttribute(indexfieldname)
                 ' "windows_user" is not read from the index. It takes the logged-on user's name.
-                If blotoof1a2 = "windows_user" Then
-                    gotatt = Environment.UserName
+                If indexfieldname = "windows_user" Then
+                    fieldvalue = Environment.UserName
                 End If
                 ' An empty attribute skips a property that is not required, so it is left out of the
                 ' row. A required one goes on to the checks below and fails.
-                If gotatt = "" And blotoof1b.ToLower <> "true" Then
-                    valield = True
+                If fieldvalue = "" And requiredflag.ToLower <> "true" Then
+                    skipproperty = True
                 End If
-                If valield = False Then
+                If skipproperty = False Then
                     If xfieldpath = "NO" Then
 
                     Else
                         ' A value of "x" in any case blanks the property and swaps the whole
                         ' destination folder for the xfield path. That path is used exactly as
                         ' read, without the character stripping or trailing slash applied above.
-                        If gotatt.ToLower = "x" Then
-                            gotatt = ""
-                            currentffield = xfieldpath
-                            ccppup = currentffield
+                        If fieldvalue.ToLower = "x" Then
+                            fieldvalue = ""
+                            destinationfolder = xfieldpath
+                            uploaddestination = destinationfolder
                         End If
                     End If
                     Dim nofail As Boolean = True
-                    If blotoof1x = "NUMBER" Then
+                    If datatype = "NUMBER" Then
                         ' Only digits pass, so "-" or "." fails. An empty value passes.
-                        For jkg As Integer = 0 To gotatt.Length - 1
-                            If Char.IsDigit(gotatt(jkg)) = False Then
+                        For i As Integer = 0 To fieldvalue.Length - 1
+                            If Char.IsDigit(fieldvalue(i)) = False Then
                                 nofail = False
                                 Exit For
                             End If
                         Next
                         If nofail = False Then
-                            cupload1 = "NO"
-                            ssttup = "**** " & blotoof1a2 & ": " & gotatt & "  - only numbers allowed.  /// FILE NOT UPLOADED *******************"
+                            uploadstatus = "NO"
+                            uploadmessage = "**** " & indexfieldname & ": " & fieldvalue & "  - only numbers allowed.  /// FILE NOT UPLOADED *******************"
                         End If
                     End If
-                    If blotoof1x = "DATE" Then
-                        nofail = checkdate(gotatt)
+                    If datatype = "DATE" Then
+                        nofail = checkdate(fieldvalue)
                         If nofail = False Then
-                            cupload1 = "NO"
-                            ssttup = "**** " & blotoof1a2 & ": " & gotatt & "  - invalid Date.  /// FILE NOT UPLOADED *******************"
+                            uploadstatus = "NO"
+                            uploadmessage = "**** " & indexfieldname & ": " & fieldvalue & "  - invalid Date.  /// FILE NOT UPLOADED *******************"
                         Else
                             ' This assumes the culture's short date uses "/" and day/month/year
                             ' order. "15/03/2021" becomes "2021-03-15 00:00:00".
-                            gotatt = CDate(gotatt).ToShortDateString
-                            Dim bbl1 As String() = gotatt.Split("/")
-                            gotatt = bbl1(2) & "-" & bbl1(1) & "-" & bbl1(0) & " 00:00:00"
+                            fieldvalue = CDate(fieldvalue).ToShortDateString
+                            Dim dateparts As String() = fieldvalue.Split("/")
+                            fieldvalue = dateparts(2) & "-" & dateparts(1) & "-" & dateparts(0) & " 00:00:00"
 
                         End If
                     End If
-                    If blotoof1x = "CHAR" Then
+                    If datatype = "CHAR" Then
                         ' The length limit is checked before escaping, so escaping can make the
                         ' stored text longer than the limit.
-                        If gotatt.Length > blotoof1a1 Then
+                        If fieldvalue.Length > maxlength Then
                             nofail = False
-                            cupload1 = "NO"
-                            ssttup = "**** " & blotoof1a2 & ": " & gotatt & "  - invalid String Size. Max: " & blotoof1a1.ToString & " Chars. /// FILE NOT UPLOADED *******************"
+                            uploadstatus = "NO"
+                            uploadmessage = "**** " & indexfieldname & ": " & fieldvalue & "  - invalid String Size. Max: " & maxlength.ToString & " Chars. /// FILE NOT UPLOADED *******************"
                         Else
-                            gotatt = convertString(gotatt)
+                            fieldvalue = convertString(fieldvalue)
                         End If
                     End If
 
-                    If blotoof1b.ToLower = "true" And gotatt = "" And nofail = True Then
+                    If requiredflag.ToLower = "true" And fieldvalue = "" And nofail = True Then
                         nofail = False
-                        cupload1 = "NO"
-                        ssttup = "**** " & blotoof1a2 & ": " & gotatt & "  - Required Field.  /// FILE NOT UPLOADED *******************"
+                        uploadstatus = "NO"
+                        uploadmessage = "**** " & indexfieldname & ": " & fieldvalue & "  - Required Field.  /// FILE NOT UPLOADED *******************"
 
                     End If
 
-                    ' The first failing property ends the loop. cupload1 is then "NO", and the
-                    ' partial row is never sent by the shown code.
+                    ' The first failing property ends the loop. uploadstatus is then "NO", and the
+                    ' partial row is never sent.
+
                     If nofail = False Then
                         Exit For
 
                     End If
-                    updposs &= " " & blotoof1d1 & "=" & Chr(34) & gotatt & Chr(34) & ""
+                    propertyrowxml &= " " & columnname & "=" & Chr(34) & fieldvalue & Chr(34)
                 End If
 
             Next
-            updposs &= " />" & "</propertyset></Propertysets>"
+            propertyrowxml &= " /></propertyset></Propertysets>"
 
-            If cupload1 <> "NO" Then checkfolderpath(currentffield)
+            If uploadstatus <> "NO" Then checkfolderpath(destinationfolder)
 
-            If cupload1 = "CREATED" Then
-                cupload1 = "OK"
+            If uploadstatus = "CREATED" Then
+                uploadstatus = "OK"
             End If
+            If uploadstatus = "OK" Then
+                filename = convertstringpath(filename)
 
-            Dim bvv As String = "NO"
-            Try
-                bvv = el.GetAttribute("pagecount")
-            Catch ex As Exception
-
-            End Try
-            If cupload1 = "OK" Then
-                currentfilenameup = convertstringpath(currentfilenameup)
-
-                upfilea(currentffield & currentfilenameup, currentcp1)
-                If cupload1 = "OK" Then
+                uploadfile(destinationfolder & filename, localfile)
+                If uploadstatus = "OK" Then
                     Dim serv As inforouter.srv = New inforouter.srv
                     serv.Url = srvurl
 
-                    Dim fstr As Xml.XmlNode = serv.AddPropertySetRow(irauth, currentffield & currentfilenameup, updposs)
+                    Dim rowresult As Xml.XmlNode = serv.AddPropertySetRow(irauth, destinationfolder & filename, propertyrowxml)
 
                     ' If the property row is rejected, the just-uploaded document is deleted below
                     ' so it does not stay without its properties.
-                    If fstr.Attributes("success").Value.ToUpperInvariant = "TRUE" Then
-                        cupload1 = "OK"
-                        ssttup = "Upload Complete and Custom Property Saved"
+                    If rowresult.Attributes("success").Value.ToUpperInvariant = "TRUE" Then
+                        uploadstatus = "OK"
+                        uploadmessage = "Upload Complete and Custom Property Saved"
                         If upsavefiles = "False" Then
                             Try
-                                My.Computer.FileSystem.DeleteFile(currentcp1)
+                                My.Computer.FileSystem.DeleteFile(localfile)
                                 My.Computer.FileSystem.DeleteFile(KCPcommand)
                                 ' dox was loaded in full before the loop, so deleting the XML file
                                 ' here does not stop the remaining files.
@@ -602,57 +591,57 @@ Partial Public Class Form1
                                 ' The index file goes beside the moved file, named "~" plus the
                                 ' file name. With keep path on, that folder is the save folder
                                 ' plus the destination path.
-                                Dim hhw As String = upsavefiles & "\"
+                                Dim indexfolder As String = upsavefiles & "\"
                                 If upkeeppath = "True" Then
-                                    Dim altc1 As String = upsavefiles & "\" & currentffield
+                                    Dim keptfolder As String = upsavefiles & "\" & destinationfolder
 
                                     Try
-                                        My.Computer.FileSystem.CreateDirectory(altc1)
-                                        My.Computer.FileSystem.MoveFile(currentcp1, altc1 & currentfilenameup, True)
+                                        My.Computer.FileSystem.CreateDirectory(keptfolder)
+                                        My.Computer.FileSystem.MoveFile(localfile, keptfolder & filename, True)
                                     Catch ex As Exception
 
                                     End Try
-                                    hhw = altc1
+                                    indexfolder = keptfolder
                                 Else
                                     Try
-                                        My.Computer.FileSystem.MoveFile(currentcp1, upsavefiles & "\" & currentfilenameup, True)
+                                        My.Computer.FileSystem.MoveFile(localfile, upsavefiles & "\" & filename, True)
                                     Catch ex As Exception
 
                                     End Try
 
                                 End If
                                 If upsaveindex = "True" Then
-                                    updposs = "<irdoc description=" & Chr(34) & "JalreZo Document" & Chr(34) & " updateinstructions=" & Chr(34) & Chr(34) & ">" & updposs & "</irdoc>"
+                                    propertyrowxml = "<irdoc description=" & Chr(34) & "JalreZo Document" & Chr(34) & " updateinstructions=" & Chr(34) & Chr(34) & ">" & propertyrowxml & "</irdoc>"
 
-                                    Dim indexf As StreamWriter = New StreamWriter(hhw & "~" & currentfilenameup, False)
-                                    indexf.WriteLine(updposs)
-                                    indexf.Close()
+                                    Dim indexwriter As StreamWriter = New StreamWriter(indexfolder & "~" & filename, False)
+                                    indexwriter.WriteLine(propertyrowxml)
+                                    indexwriter.Close()
 
                                 End If
                             Catch ex As Exception
 
                             End Try
                         End If
-                        reportprogress1 = True
-                        upfile.ReportProgress(cctotall)
+                        reportingprogress = True
+                        upfile.ReportProgress(uploadcount)
                     Else
                         'delete document
-                        serv.DeleteDocument(irauth, currentffield & currentfilenameup)
-                        cupload1 = "CP: " & fstr.Attributes("error").Value.ToString
-                        ssttup = cupload1 & " /// FILE NOT UPLOADED *******************"
-                        reportprogress1 = True
-                        upfile.ReportProgress(cctotall)
+                        serv.DeleteDocument(irauth, destinationfolder & filename)
+                        uploadstatus = "CP: " & rowresult.Attributes("error").Value
+                        uploadmessage = uploadstatus & " /// FILE NOT UPLOADED *******************"
+                        reportingprogress = True
+                        upfile.ReportProgress(uploadcount)
                     End If
                 Else
-                    ssttup = cupload1 & " /// FILE NOT UPLOADED *******************"
-                    reportprogress1 = True
-                    upfile.ReportProgress(cctotall)
+                    uploadmessage = uploadstatus & " /// FILE NOT UPLOADED *******************"
+                    reportingprogress = True
+                    upfile.ReportProgress(uploadcount)
                 End If
 
             Else
-                If cupload1 <> "NO" Then ssttup = cupload1 & " /// FILE NOT UPLOADED *******************"
-                reportprogress1 = True
-                upfile.ReportProgress(cctotall)
+                If uploadstatus <> "NO" Then uploadmessage = uploadstatus & " /// FILE NOT UPLOADED *******************"
+                reportingprogress = True
+                upfile.ReportProgress(uploadcount)
             End If
         Next
     End Sub
@@ -662,24 +651,24 @@ Partial Public Class Form1
     ''' its range, the value stays at the sentinel and the date counts as invalid. A real input of
     ''' 01/01/1910 is also reported as invalid.
     ''' </summary>
-    Private Function checkdate(dobt As String) As Boolean
-        Dim cdatet As Boolean = True
-        Dim dtpvalent As New DateTimePicker
+    Private Function checkdate(datetext As String) As Boolean
+        Dim dateisvalid As Boolean = True
+        Dim datepicker As New DateTimePicker
         ' Dots are read as date separators, so "15.03.2021" is handled like "15/03/2021".
-        If dobt.Contains(".") Then
-            dobt = dobt.Replace(".", "/")
+        If datetext.Contains(".") Then
+            datetext = datetext.Replace(".", "/")
         End If
-        dtpvalent.Value = CDate("01/01/1910")
-        Dim fileDate As String = dobt
+        datepicker.Value = CDate("01/01/1910")
         Try
-            dtpvalent.Value = CDate(fileDate)
+            datepicker.Value = CDate(datetext)
+
 
         Catch ex As Exception
 
         End Try
-        If DateTime.Compare(dtpvalent.Value, CDate("01/01/1910")) = 0 Then
-            cdatet = False
+        If DateTime.Compare(datepicker.Value, CDate("01/01/1910")) = 0 Then
+            dateisvalid = False
         End If
-        Return cdatet
+        Return dateisvalid
     End Function
 End Class

@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' Logs in with the typed credentials, saves them to the connection's config.ini, and records
     ''' the connection in the current job's connection.txt. irauth stays "NO" unless login succeeds.
     ''' </summary>
-    Private Sub testconnec()
+    Private Sub testconnection()
         irauth = "NO"
         connectionb.ToolTipText = "NO"
         errorcon.Text = ""
@@ -27,18 +27,17 @@ Partial Public Class Form1
             If srvurl.EndsWith("/") = True Then srvurl = srvurl & "srv.asmx" Else srvurl = srvurl & "/srv.asmx"
             ws.Url = srvurl
             Dim rElement As XmlElement = ws.AuthenticateUser(uname.Text, upass.Text)
-            Dim retstring As String = rElement.GetAttribute("success")
             If rElement.GetAttribute("success") = "true" Then
                 irauth = rElement.GetAttribute("ticket")
                 'If connection is using a newly entered webserivce url then create a new config file and connection files folders. Do this check by looking at whether the ir url textbox is enabled or not
                 If irurl.Enabled = True Then
-                    Dim odir As String = irurl.Text
-                    odir = odir.Replace(":", "-")
-                    odir = odir.Replace("//", "(")
-                    odir = odir.Replace("/", ")")
-                    My.Computer.FileSystem.CreateDirectory(connectionsfolder & odir)
-                    connectionFile = connectionFile & odir & "\config.ini"
-                    node.Tag = connectionsfolder & odir & "\"
+                    Dim connectionfolder As String = irurl.Text
+                    connectionfolder = connectionfolder.Replace(":", "-")
+                    connectionfolder = connectionfolder.Replace("//", "(")
+                    connectionfolder = connectionfolder.Replace("/", ")")
+                    My.Computer.FileSystem.CreateDirectory(connectionsfolder & connectionfolder)
+                    connectionFile = connectionFile & connectionfolder & "\config.ini"
+                    node.Tag = connectionsfolder & connectionfolder & "\"
                     irurl.Enabled = False
                 Else
                     connectionFile = node.Tag + "config.ini"
@@ -60,9 +59,7 @@ Partial Public Class Form1
                 End With
                 'Save connection settings to connection file
                 Dim xe As XElement
-                Dim passstore As String
                 xe = XElement.Load(connectionFile)
-                passstore = upass.Text
                 xe.Element("webserviceurl").Value = irurl.Text
                 xe.Element("username").Value = uname.Text
                 xe.Element("password").Value = wrapper.EncryptData(upass.Text)
@@ -72,14 +69,14 @@ Partial Public Class Form1
                 errorcon.Text = "Connection OK"
 
                 'Save last connection to file, this will be loaded when app restarts
-                Dim wjob As String = currentjobname
+                Dim selectedjob As String = currentjobname
                 ' When the job list is shown, its selected job takes the place of the current job
                 ' name.
-                If joblist.Visible = True Then wjob = joblist.Text
-                Dim job As String = jobsfolder & wjob & "\"
+                If joblist.Visible = True Then selectedjob = joblist.Text
+                Dim job As String = jobsfolder & selectedjob & "\"
                 My.Computer.FileSystem.CreateDirectory(job)
-                Dim sw2 As New StreamWriter(job & "connection.txt", False)
-                sw2.WriteLine(node.Tag)
+                Dim connectionwriter As New StreamWriter(job & "connection.txt", False)
+                connectionwriter.WriteLine(node.Tag)
                 ' The saved location is kept only when this connection folder matches the one the
                 ' location was recorded under. Otherwise currentpath is reset to "NO" and a new
                 ' location must be chosen.
@@ -93,7 +90,7 @@ Partial Public Class Form1
                     locationb.BackColor = Color.MistyRose
                 End If
                 currentconnection = node.Tag
-                sw2.Close()
+                connectionwriter.Close()
                 locationb.Enabled = True
                 custompropertyb.Enabled = True
                 othersetb.Enabled = True
@@ -122,7 +119,7 @@ Partial Public Class Form1
     End Sub
     Private Sub errorcon_TextChanged(sender As Object, e As System.EventArgs) Handles errorcon.TextChanged
         Try
-            ' The green state depends on the exact text "Connection OK" that testconnec writes.
+            ' The green state depends on the exact text "Connection OK" that testconnection writes.
             If errorcon.Text = "" Then
                 errorcon.Visible = False
             ElseIf errorcon.Text = "Connection OK" Then
@@ -135,15 +132,15 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub geldoma_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles geldoma.DoWork
+    Private Sub getlibraries_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles getlibraries.DoWork
         loadlibrary()
     End Sub
     ''' <summary>
-    ''' Runs on the geldoma worker and fills the off-screen ffl tree. RunWorkerCompleted copies it
-    ''' into tirfolders on the UI thread.
+    ''' Runs on the getlibraries worker and fills the off-screen librarytree. RunWorkerCompleted
+    ''' copies it into tirfolders on the UI thread.
     ''' </summary>
     Private Sub loadlibrary()
-        ffl = New TreeView
+        librarytree = New TreeView
         ' validticket is expected to set irauth. "NO" afterwards means there is no usable ticket.
         irauth = "NO"
         validticket()
@@ -151,7 +148,7 @@ Partial Public Class Form1
             MsgBox("Unable to Connect to infoRouter. Please try again or contact support")
             Exit Sub
         End If
-        ffl.Nodes.Clear()
+        librarytree.Nodes.Clear()
         Dim ws As srv
         Try
             ws = New srv
@@ -170,25 +167,25 @@ Partial Public Class Form1
                         If currentusername = "sysadmin" Then
                             addnode = True
                         Else
-                            Dim rrElement As XmlElement = ws.GetAccessList(irauth, domname)
-                            If rrElement.GetAttribute("success") = "true" Then
-                                For Each acUser As XmlElement In rrElement.GetElementsByTagName("User")
-                                    Dim uname As String = acUser.GetAttribute("UserName")
-                                    uname = uname.ToLower
-                                    Dim cuser As String = currentusername.ToLower
+                            Dim accessElement As XmlElement = ws.GetAccessList(irauth, domname)
+                            If accessElement.GetAttribute("success") = "true" Then
+                                For Each acUser As XmlElement In accessElement.GetElementsByTagName("User")
+                                    Dim accessuser As String = acUser.GetAttribute("UserName")
+                                    accessuser = accessuser.ToLower
+                                    Dim currentuser As String = currentusername.ToLower
                                     ' User names are compared case-insensitively.
-                                    If uname = cuser Then
+                                    If accessuser = currentuser Then
                                         addnode = True
                                         Exit For
                                     End If
                                 Next
                             Else
-                                Dim errore As String = rrElement.GetAttribute("error")
+                                Dim accesserror As String = accessElement.GetAttribute("error")
                                 ' When the access list itself is refused for "Insufficient
                                 ' rights", the library is still offered. It is dropped only if the
                                 ' error names the Read, No Access or List level.
-                                If errore.Contains("Insufficient rights") Then
-                                    If errore.Contains("(Read)") Or errore.Contains("(No Access)") Or errore.Contains("(List)") Then
+                                If accesserror.Contains("Insufficient rights") Then
+                                    If accesserror.Contains("(Read)") Or accesserror.Contains("(No Access)") Or accesserror.Contains("(List)") Then
                                     Else
                                         addnode = True
                                     End If
@@ -196,7 +193,7 @@ Partial Public Class Form1
                             End If
                         End If
                         If addnode = True Then
-                            Dim mnode As TreeNode = ffl.Nodes.Add(domname)
+                            Dim mnode As TreeNode = librarytree.Nodes.Add(domname)
                             mnode.Tag = domname
                         End If
                     End If
@@ -210,7 +207,7 @@ Partial Public Class Form1
             ws = Nothing
         End Try
     End Sub
-    Private Sub geldoma_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles geldoma.RunWorkerCompleted
+    Private Sub getlibraries_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles getlibraries.RunWorkerCompleted
         pinit.SendToBack()
         tirfolders.Nodes.Clear()
         With locationpanel
@@ -223,20 +220,19 @@ Partial Public Class Form1
         auto1l.Items.Clear()
         auto2l.Items.Clear()
 
-        If ffl.Nodes.Count > 0 Then
-            For Each j In ffl.Nodes
-                Dim mnode As TreeNode = tirfolders.Nodes.Add(CType(j, TreeNode).Text)
-                mnode.Tag = CType(j, TreeNode).Text
+        If librarytree.Nodes.Count > 0 Then
+            For Each librarynode As TreeNode In librarytree.Nodes
+                Dim mnode As TreeNode = tirfolders.Nodes.Add(librarynode.Text)
+                mnode.Tag = librarynode.Text
             Next
             Dim jobfolder As String = jobsfolder & currentjobname & "\"
             Dim atend As Boolean = False
             ' The path fields are loaded first so that fields already used in the path are not
             ' offered again in auto1l.
             loadcurrentpath()
-            Dim srsw As New System.IO.StreamReader(jobfolder & "fields.txt")
-            atend = False
+            Dim fieldsreader As New System.IO.StreamReader(jobfolder & "fields.txt")
             Do Until atend = True
-                Dim fieldname As String = srsw.ReadLine
+                Dim fieldname As String = fieldsreader.ReadLine
                 ' For strings, comparing with Nothing also matches "", so blank lines are skipped.
                 ' An empty file gives one ReadLine of Nothing before EndOfStream ends the loop.
                 If fieldname <> Nothing Then
@@ -244,10 +240,10 @@ Partial Public Class Form1
                         If auto1l.Items.Contains(fieldname) = False Then auto1l.Items.Add(fieldname)
                     End If
                 End If
-                atend = srsw.EndOfStream
+                atend = fieldsreader.EndOfStream
 
             Loop
-            srsw.Close()
+            fieldsreader.Close()
             ppanel3.Visible = True
         Else
             ' The "NO" tag marks this placeholder, and AfterSelect ignores it.
@@ -265,25 +261,23 @@ Partial Public Class Form1
     Private Sub loadcurrentpath()
 
         auto2l.Items.Clear()
-        Dim ta As String = ""
+        Dim fieldtag As String = ""
         Dim intag As Boolean = False
-        Dim charcount As Integer = 0
         For Each char1 As Char In currentpath
-            charcount = charcount + 1
-            If CType(char1, String) = "<" Then
+            If char1 = "<" Then
                 intag = True
-                ta = ""
-            ElseIf CType(char1, String) = ">" Then
+                fieldtag = ""
+            ElseIf char1 = ">" Then
                 intag = False
             End If
             If intag = True Then
-                If CType(char1, String) <> "<" Then
-                    ta = ta & char1
+                If char1 <> "<" Then
+                    fieldtag = fieldtag & char1
                 End If
             Else
-                If CType(char1, String) = ">" Then
-                    If auto2l.Items.Contains(ta) = False Then
-                        auto2l.Items.Add(ta)
+                If char1 = ">" Then
+                    If auto2l.Items.Contains(fieldtag) = False Then
+                        auto2l.Items.Add(fieldtag)
                     End If
                 End If
             End If
@@ -297,7 +291,7 @@ Partial Public Class Form1
             selectnode = tirfolders.SelectedNode
             If selectnode.Tag = "NO" Then
             Else
-                foldll = New TreeView
+                foldertree = New TreeView
                 ' Children are cleared before reloading so that selecting a node again does not
                 ' duplicate its subfolders.
                 selectnode.Nodes.Clear()
@@ -345,13 +339,11 @@ Partial Public Class Form1
     Private Sub makesamplepath()
         Dim sn As TreeNode = tirfolders.SelectedNode
         Dim newpath As String = "/"
-        For Each fss In auto2l.Items
-            newpath = newpath & "<" & CType(fss, String) & ">/"
+        For Each pathfield As String In auto2l.Items
+            newpath = newpath & "<" & pathfield & ">/"
         Next
         If sn Is Nothing Then
-            Dim str As String = samplepath.Text
-            Dim s2 As String() = str.Split("<")
-            samplepath.Text = s2(0) & newpath
+            samplepath.Text = samplepath.Text.Split("<")(0) & newpath
         Else
             samplepath.Text = sn.Tag + newpath
         End If
@@ -393,14 +385,12 @@ Partial Public Class Form1
             Dim rElement As XmlElement = ws.GetFolders(irauth, sn.Tag, True, False, True, False)
             If rElement.GetAttribute("success") = "true" Then
                 For Each fNode As XmlElement In rElement.GetElementsByTagName("folder")
+                    Dim foldername As String = fNode.GetAttribute("Name")
 
-                    Dim addnode As Boolean = False
-                    Dim itext As String = fNode.GetAttribute("Name")
-
-                    Dim newNode As TreeNode = sn.Nodes.Add(itext)
+                    Dim newNode As TreeNode = sn.Nodes.Add(foldername)
                     ' Tags carry the full path from the library down, so makesamplepath can use
                     ' the tag directly.
-                    newNode.Tag = sn.Tag + "/" + itext
+                    newNode.Tag = sn.Tag + "/" + foldername
                 Next
             Else
 
@@ -438,42 +428,42 @@ Partial Public Class Form1
         End Try
     End Sub
     Private Sub autoadd_Click(sender As System.Object, e As System.EventArgs) Handles autoadd.Click
-        ' autoadd is enabled only while auto1l has a selection, so z is expected to be a valid
-        ' index.
-        Dim z As Integer = auto1l.SelectedIndex
+        ' autoadd is enabled only while auto1l has a selection, so itemindex is expected to be valid.
 
-        auto2l.Items.Add(auto1l.Items.Item(z))
-        auto1l.Items.RemoveAt(z)
+        Dim itemindex As Integer = auto1l.SelectedIndex
+
+        auto2l.Items.Add(auto1l.Items.Item(itemindex))
+        auto1l.Items.RemoveAt(itemindex)
         makesamplepath()
     End Sub
     Private Sub autodel_Click(sender As System.Object, e As System.EventArgs) Handles autodel.Click
-        Dim z As Integer = auto2l.SelectedIndex
-        auto1l.Items.Add(auto2l.Items.Item(z))
-        auto2l.Items.RemoveAt(z)
+        Dim itemindex As Integer = auto2l.SelectedIndex
+        auto1l.Items.Add(auto2l.Items.Item(itemindex))
+        auto2l.Items.RemoveAt(itemindex)
         makesamplepath()
     End Sub
 
     Private Sub loadcpp_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles loadcpp.DoWork
-        loadCP()
+        loadpropertysets()
     End Sub
-    Private Sub loadCP()
+    Private Sub loadpropertysets()
         validticket()
-        cpli = New TreeView
+        propertysettree = New TreeView
         Dim ws As srv
         Try
             ws = New srv
             ws.Url = srvurl
-            Dim rElement As XmlElement = ws.GetPropertySetDefinitions1(irauth, dname, True, False, False)
+            Dim rElement As XmlElement = ws.GetPropertySetDefinitions1(irauth, libraryname, True, False, False)
             If rElement.GetAttribute("success") = "true" Then
                 Dim rtElement As XmlElement = rElement.ChildNodes(0)
                 For Each fNode As XmlElement In rtElement.ChildNodes
-                    Dim itext As String = fNode.GetAttribute("Caption").ToString()
-                    Dim cpname As String = fNode.GetAttribute("Name").ToString
-                    Dim syt As String = fNode.GetAttribute("SystemUseOnly").ToString
+                    Dim setcaption As String = fNode.GetAttribute("Caption")
+                    Dim setname As String = fNode.GetAttribute("Name")
+                    Dim systemuseonly As String = fNode.GetAttribute("SystemUseOnly")
                     ' Only property sets whose SystemUseOnly is exactly "FALSE" are offered.
-                    If syt = "FALSE" Then
-                        Dim newNode As TreeNode = cpli.Nodes.Add(itext)
-                        newNode.Tag = cpname
+                    If systemuseonly = "FALSE" Then
+                        Dim newNode As TreeNode = propertysettree.Nodes.Add(setcaption)
+                        newNode.Tag = setname
                     End If
 
                 Next
@@ -490,29 +480,28 @@ Partial Public Class Form1
     Private Sub loadcpp_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles loadcpp.RunWorkerCompleted
         cpassign.Visible = False
         pinit.SendToBack()
-        If cpli.Nodes.Count > 0 Then
+        If propertysettree.Nodes.Count > 0 Then
 
-            Dim newNode2 As ToolStripMenuItem = Nothing
+            Dim selecteditem As ToolStripMenuItem = Nothing
             ' The first line of the custom property file holds the previously chosen property set
             ' caption. If none matches, the first set is selected.
-            Dim sstr As String = returnfromtextfile(0)
-            For Each j In cpli.Nodes
-                Dim xc As TreeNode = j
-                Dim newNode As ToolStripMenuItem = CType(cpselec.DropDownItems.Add(xc.Text), ToolStripMenuItem)
-                newNode.Image = cpselec.Image
-                newNode.Tag = xc.Tag
-                AddHandler newNode.Click, AddressOf tsbbClick
-                If newNode.Text = sstr Then
-                    newNode2 = newNode
+            Dim savedset As String = returnfromtextfile(0)
+            For Each setnode As TreeNode In propertysettree.Nodes
+                Dim setitem As ToolStripMenuItem = CType(cpselec.DropDownItems.Add(setnode.Text), ToolStripMenuItem)
+                setitem.Image = cpselec.Image
+                setitem.Tag = setnode.Tag
+                AddHandler setitem.Click, AddressOf propertysetitem_Click
+                If setitem.Text = savedset Then
+                    selecteditem = setitem
                 End If
             Next
             cpselec.Visible = True
-            If newNode2 Is Nothing Then newNode2 = cpselec.DropDownItems.Item(0)
-            cpselec.Text = newNode2.Text
-            cpselec.Tag = newNode2.Tag
-            ddclick(newNode2)
+            If selecteditem Is Nothing Then selecteditem = cpselec.DropDownItems.Item(0)
+            cpselec.Text = selecteditem.Text
+            cpselec.Tag = selecteditem.Tag
+            selectpropertyset(selecteditem)
         Else
-            MsgBox("Unable to find custom properties for library: " & Environment.NewLine & Environment.NewLine & dname)
+            MsgBox("Unable to find custom properties for library: " & Environment.NewLine & Environment.NewLine & libraryname)
         End If
         With custompropertypanel
             .BringToFront()
@@ -520,70 +509,68 @@ Partial Public Class Form1
             .Visible = True
         End With
     End Sub
-    Private Sub tsbbClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub propertysetitem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim clickedItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
-        ddclick(clickedItem)
+        selectpropertyset(clickedItem)
         cpassign.Visible = False
     End Sub
 
-    Private Sub ddclick(ByVal dropselecit As ToolStripMenuItem)
+    Private Sub selectpropertyset(ByVal setitem As ToolStripMenuItem)
         ' Reselecting the current item returns early and does not reload its fields.
-        If pitem Is dropselecit Then Exit Sub
-        If pitem Is Nothing Then
+        If checkedpropertysetitem Is setitem Then Exit Sub
+        If checkedpropertysetitem Is Nothing Then
         Else
-            pitem.Checked = False
+            checkedpropertysetitem.Checked = False
         End If
-        pitem = dropselecit
-        dropselecit.Checked = True
-        cpselec.Text = dropselecit.Text
-        cpselec.Tag = dropselecit.Tag
+        checkedpropertysetitem = setitem
+        setitem.Checked = True
+        cpselec.Text = setitem.Text
+        cpselec.Tag = setitem.Tag
         cpfields.Nodes.Clear()
-        loadFields(dropselecit.Tag)
+        loadFields(setitem.Tag)
     End Sub
 
-    Private Sub loadFields(ByVal pn As String)
+    Private Sub loadFields(ByVal propertysetname As String)
         validticket()
         Dim ws As srv
         Try
             ws = New srv
             ws.Url = srvurl
-            Dim rElement As XmlElement = ws.GetPropertySetDefinition(irauth, pn)
+            Dim rElement As XmlElement = ws.GetPropertySetDefinition(irauth, propertysetname)
             If rElement.GetAttribute("success") = "true" Then
-                ' The second child of the first child holds the field definitions. The string "1"
-                ' is converted to the integer index 1.
-                Dim rtElement As XmlElement = rElement.FirstChild.ChildNodes("1")
+                ' The second child of the first child holds the field definitions.
+                Dim rtElement As XmlElement = rElement.FirstChild.ChildNodes(1)
                 cpfields.Controls.Clear()
-                ' Any index other than 0 returns the second line of the custom property file. That
-                ' line holds the saved mappings separated by "¬", each in the same
-                ' FieldName%Type%Required%Length^value form as the tags.
-                Dim mapped As String = returnfromtextfile(54)
+                ' The second line of the custom property file holds the saved mappings separated
+                ' by "¬", each in the same FieldName%Type%Required%Length^value form as the tags.
+                Dim mapped As String = returnfromtextfile(1)
                 Dim maparray() As String = Split(mapped, "¬")
 
 
                 For Each fNode As XmlElement In rtElement.GetElementsByTagName("field")
-                    Dim itext As String = fNode.GetAttribute("Caption").ToString()
-                    Dim cpname As String = fNode.GetAttribute("DataLength").ToString()
-                    Dim fieldname As String = fNode.GetAttribute("FieldName").ToString
-                    Dim cptype As String = fNode.GetAttribute("DataType").ToString()
-                    Dim cpreq As String = fNode.GetAttribute("Required").ToString()
-                    Dim newNode As TreeNode = cpfields.Nodes.Add(itext & " - NA")
+                    Dim fieldcaption As String = fNode.GetAttribute("Caption")
+                    Dim datalength As String = fNode.GetAttribute("DataLength")
+                    Dim fieldname As String = fNode.GetAttribute("FieldName")
+                    Dim cptype As String = fNode.GetAttribute("DataType")
+                    Dim cpreq As String = fNode.GetAttribute("Required")
+                    Dim newNode As TreeNode = cpfields.Nodes.Add(fieldcaption & " - NA")
                     With newNode
                         ' Tag format is FieldName%DataType%required%DataLength^mapping. "NO100NO"
                         ' marks an unmapped field and is shown as "NA".
-                        .Tag = fieldname & "%" & cptype & "%" & cpreq.ToLower & "%" & cpname.ToString & "^NO100NO"
+                        .Tag = fieldname & "%" & cptype & "%" & cpreq.ToLower & "%" & datalength & "^NO100NO"
                     End With
                     If maparray.Count > 0 Then
-                        For Each y As String In maparray
-                            Dim imp() As String = y.Split("^")
-                            Dim gu As String = fieldname & "%" & cptype & "%" & cpreq & "%" & cpname.ToString
-                            Dim ft As String = imp(0)
+                        For Each savedmapping As String In maparray
+                            Dim savedparts() As String = savedmapping.Split("^")
+                            Dim fielddefinition As String = fieldname & "%" & cptype & "%" & cpreq & "%" & datalength
+                            Dim saveddefinition As String = savedparts(0)
                             ' Comparison ignores case, so the Required value matches whether or
                             ' not it was lowercased when saved.
-                            If gu.ToUpper = ft.ToUpper Then
-                                Dim values As String = imp(1)
-                                If values = "NO100NO" Then values = "NA"
-                                newNode.Text = itext & " - " & values
-                                newNode.Tag = fieldname & "%" & cptype & "%" & cpreq & "%" & cpname.ToString & "^" & imp(1)
+                            If fielddefinition.ToUpper = saveddefinition.ToUpper Then
+                                Dim mappedfield As String = savedparts(1)
+                                If mappedfield = "NO100NO" Then mappedfield = "NA"
+                                newNode.Text = fieldcaption & " - " & mappedfield
+                                newNode.Tag = fieldname & "%" & cptype & "%" & cpreq & "%" & datalength & "^" & savedparts(1)
                                 Exit For
                             End If
                         Next
@@ -604,23 +591,23 @@ Partial Public Class Form1
             cpfdetails.Text = ""
             assignfield.Enabled = False
             cpassign.Visible = True
-            Dim scn As TreeNode = cpfields.SelectedNode
+            Dim fieldnode As TreeNode = cpfields.SelectedNode
             ' The node text is "Caption - value", and index 1 gives the mapped field or "NA".
-            Dim cpf As String = returntag(scn.Text, 1, "-")
-            If cpf = "NA" Then
+            Dim mappedfield As String = returntag(fieldnode.Text, 1, "-")
+            If mappedfield = "NA" Then
                 assignfield.Enabled = True
             Else
-                cpflist.SelectedItem = cpf
+                cpflist.SelectedItem = mappedfield
             End If
 
 
 
-            Dim valuesarray() As String = returntag(scn.Tag, 0, "^").Split("%")
+            Dim fielddefinition() As String = returntag(fieldnode.Tag, 0, "^").Split("%")
             With cpfdetails
-                .Text = "Name: " & valuesarray(0) & Environment.NewLine
-                .Text = .Text & "Type: " & valuesarray(1) & Environment.NewLine
-                .Text = .Text & "Required: " & valuesarray(2) & Environment.NewLine
-                .Text = .Text & "Length: " & valuesarray(3) & Environment.NewLine
+                .Text = "Name: " & fielddefinition(0) & Environment.NewLine
+                .Text = .Text & "Type: " & fielddefinition(1) & Environment.NewLine
+                .Text = .Text & "Required: " & fielddefinition(2) & Environment.NewLine
+                .Text = .Text & "Length: " & fielddefinition(3) & Environment.NewLine
             End With
         Catch ex As Exception
 
@@ -631,16 +618,16 @@ Partial Public Class Form1
     ''' 0 returns the first line and any other value returns the second. A missing file gives "NO",
     ''' and a file with one line gives Nothing for the second.
     ''' </summary>
-    Private Function returnfromtextfile(ByVal linen As Integer) As String
+    Private Function returnfromtextfile(ByVal linenumber As Integer) As String
         If My.Computer.FileSystem.FileExists(currentcp) Then
             Dim sr As New StreamReader(currentcp)
-            Dim l1 As String = sr.ReadLine()
-            Dim l2 As String = sr.ReadLine()
+            Dim firstline As String = sr.ReadLine()
+            Dim secondline As String = sr.ReadLine()
             sr.Close()
-            If linen = 0 Then
-                Return l1
+            If linenumber = 0 Then
+                Return firstline
             Else
-                Return l2
+                Return secondline
             End If
         Else
             Return "NO"
@@ -649,19 +636,19 @@ Partial Public Class Form1
     ''' <summary>
     ''' For example "Invoice - NA" with "-" and index 1 gives "NA".
     ''' </summary>
-    Private Function returntag(ByVal sn As String, ByVal reval As Integer, ByVal splitc As String) As String
+    Private Function returntag(ByVal fieldtext As String, ByVal index As Integer, ByVal delimiter As String) As String
         ' A caption may hold "-" itself, so node text splits on " - " alone.
-        If splitc = "-" Then Return Split(sn, " - ")(reval)
-        sn = sn.Replace(" - ", "-")
-        Dim csplit As String() = sn.Split(splitc)
-        Return csplit(reval)
+        If delimiter = "-" Then Return Split(fieldtext, " - ")(index)
+        fieldtext = fieldtext.Replace(" - ", "-")
+        Return fieldtext.Split(delimiter)(index)
+
     End Function
-    Private Sub fieldlist_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cpflist.SelectedIndexChanged
+    Private Sub cpflist_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cpflist.SelectedIndexChanged
         Try
-            Dim scn As TreeNode = cpfields.SelectedNode
-            Dim cpf As String = returntag(scn.Text, 1, "-")
+            Dim fieldnode As TreeNode = cpfields.SelectedNode
+            Dim mappedfield As String = returntag(fieldnode.Text, 1, "-")
             ' Assigning is offered only when the chosen field differs from the current mapping.
-            If cpf = cpflist.Text Then
+            If mappedfield = cpflist.Text Then
                 assignfield.Enabled = False
             Else
                 assignfield.Enabled = True

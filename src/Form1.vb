@@ -16,11 +16,11 @@ Partial Public Class Form1
     Dim irauth As String
     Dim iruname As String
     Dim irupass As String
-    Dim irurrl As String
+    Dim connectionurl As String
     Dim xfieldpath As String
     Dim jobsfolder As String
     Dim KCPcommand As String
-    Dim kcpcommexistis As Boolean
+    Dim kcpcommandexists As Boolean
     ''' <summary>
     ''' Until assigned, these Date fields hold Date.MinValue, and Boolean and Integer fields default
     ''' to False and 0.
@@ -30,7 +30,7 @@ Partial Public Class Form1
     Dim pccode As String
     Dim wrapper As Simple3Des
     Dim logsfilesettings As String
-    Dim ffilecount As Integer
+    Dim batchfilecount As Integer
     ''' <summary>
     ''' Declared without WithEvents, so its events cannot be used in a Handles clause and need
     ''' AddHandler; it stays Nothing until assigned.
@@ -38,7 +38,7 @@ Partial Public Class Form1
     Dim fieldslist As ListBox
     Dim XMLtoprocess As String
     Dim hideandclose As Boolean
-    Dim pitemjob As ToolStripMenuItem
+    Dim checkedjobitem As ToolStripMenuItem
     Dim currentconnection As String
     Dim currentpath As String
     Dim currentcp As String
@@ -53,28 +53,28 @@ Partial Public Class Form1
     ''' Like fieldslist, these TreeView fields are Nothing until assigned and take handlers only
     ''' through AddHandler.
     ''' </summary>
-    Dim ffl As TreeView
+    Dim librarytree As TreeView
     Dim selectnode As TreeNode
-    Dim foldll As TreeView
-    Dim cpli As TreeView
-    Dim dname As String
-    Dim pitem As ToolStripMenuItem
-    Dim cupload1 As String
+    Dim foldertree As TreeView
+    Dim propertysettree As TreeView
+    Dim libraryname As String
+    Dim checkedpropertysetitem As ToolStripMenuItem
+    Dim uploadstatus As String
     Dim affields As ListBox
-    Dim cpsett As TreeView
-    Dim uppropname As String
-    Dim cctotall As Integer
-    Dim irpp111a As String
-    Dim uploaderrortrue As Boolean
+    Dim propertymappings As TreeView
+    Dim uploadpropertyset As String
+    Dim uploadcount As Integer
+    Dim uploadlocation As String
+    Dim uploadfailed As Boolean
     Dim upsavefiles As String
     Dim upkeeppath As String
     Dim upsaveindex As String
     Dim uplogfolder As String
     Dim uploadedfileID As String
-    Dim ccffup As String
-    Dim ccppup As String
-    Dim ssttup As String
-    Dim reportprogress1 As Boolean
+    Dim uploadlocalfile As String
+    Dim uploaddestination As String
+    Dim uploadmessage As String
+    Dim reportingprogress As Boolean
 
     ''' <summary>
     ''' Container the designer uses for non-control components; disposing it disposes everything
@@ -190,10 +190,10 @@ Partial Public Class Form1
         irauth = "NO"
         Try
             Dim xe As XElement = XElement.Load(currentconnection & "config.ini")
-            irurrl = xe.Element("webserviceurl").Value
+            connectionurl = xe.Element("webserviceurl").Value
             iruname = xe.Element("username").Value
             irupass = wrapper.DecryptData(xe.Element("password").Value)
-            srvurl = irurrl
+            srvurl = connectionurl
             If srvurl.EndsWith("/") = True Then srvurl = srvurl & "srv.asmx" Else srvurl = srvurl & "/srv.asmx"
             Dim ws As New inforouter.srv
             ws.Url = srvurl
@@ -235,7 +235,7 @@ Partial Public Class Form1
         irurl.Text = ""
         uname.Text = ""
         upass.Text = ""
-        ' testconnec adds a node for an enabled irurl.
+        ' testconnection adds a node for an enabled irurl.
         irurl.Enabled = True
         conlist.SelectedNode = Nothing
         connectionname.Text = "New connection:"
@@ -265,7 +265,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub connectb_Click(sender As Object, e As EventArgs) Handles connectb.Click
-        testconnec()
+        testconnection()
     End Sub
 
     Private Sub connectionfields_TextChanged(sender As Object, e As EventArgs) Handles irurl.TextChanged, uname.TextChanged, upass.TextChanged
@@ -280,8 +280,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub checkcommand_DoWork(sender As Object, e As DoWorkEventArgs) Handles checkcommand.DoWork
         If e.Argument.Count > 0 Then KCPcommand = e.Argument(0)
-        kcpcommexistis = KCPcommand <> "" AndAlso FileExists(KCPcommand)
-        If kcpcommexistis = False Then Exit Sub
+        kcpcommandexists = KCPcommand <> "" AndAlso FileExists(KCPcommand)
+        If kcpcommandexists = False Then Exit Sub
         Dim command() As String = IO.File.ReadAllLines(KCPcommand)
         currentjobname = command(0)
         XMLtoprocess = command(2)
@@ -289,9 +289,9 @@ Partial Public Class Form1
         Dim dox As New Xml.XmlDocument
         dox.Load(XMLtoprocess)
         Dim fields As New List(Of String)
-        ffilecount = 0
+        batchfilecount = 0
         For Each el As Xml.XmlElement In dox.GetElementsByTagName("file")
-            ffilecount += 1
+            batchfilecount += 1
             For Each att As Xml.XmlAttribute In el.Attributes
                 If att.Name <> "Path" And att.Name <> "File" And fields.Contains(att.Name) = False Then fields.Add(att.Name)
             Next
@@ -301,10 +301,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub checkcommand_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles checkcommand.RunWorkerCompleted
-        If kcpcommexistis Then
+        If kcpcommandexists Then
             jobname.Text = currentjobname
             batchname.Text = e.Result
-            filecount.Text = ffilecount.ToString
+            filecount.Text = batchfilecount.ToString
             joblist.Visible = False
             loadpsettings.RunWorkerAsync()
         Else
@@ -319,11 +319,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub joblistitem_Click(sender As Object, e As EventArgs)
-        If pitemjob IsNot Nothing Then pitemjob.Checked = False
-        pitemjob = sender
-        pitemjob.Checked = True
-        joblist.Text = pitemjob.Text
-        currentjobname = pitemjob.Text
+        If checkedjobitem IsNot Nothing Then checkedjobitem.Checked = False
+        checkedjobitem = sender
+        checkedjobitem.Checked = True
+        joblist.Text = checkedjobitem.Text
+        currentjobname = checkedjobitem.Text
         loadpsettings.RunWorkerAsync()
     End Sub
 
@@ -345,7 +345,7 @@ Partial Public Class Form1
         xfieldpath = job & "xfield.txt"
         Dim other() As String = {"", "", "", "", "", "", "", ""}
         If currentother <> "NO" Then other = IO.File.ReadAllLines(currentother)
-        autorunjob = kcpcommexistis And other(6) = "True" And currentconnection <> "NO" And currentpath <> "NO" And currentcp <> "NO"
+        autorunjob = kcpcommandexists And other(6) = "True" And currentconnection <> "NO" And currentpath <> "NO" And currentcp <> "NO"
         hideandclose = autorunjob And other(7) = "True"
     End Sub
 
@@ -365,14 +365,14 @@ Partial Public Class Form1
             If hideandclose Then
                 Hide()
             End If
-            startuploadfiless()
+            startuploadfiles()
         End If
     End Sub
 
     Private Sub locationb_Click(sender As Object, e As EventArgs) Handles locationb.Click
         pstatus.Text = "Loading libraries... Please wait"
         pinit.BringToFront()
-        geldoma.RunWorkerAsync()
+        getlibraries.RunWorkerAsync()
     End Sub
 
     ''' <summary>
@@ -380,8 +380,8 @@ Partial Public Class Form1
     ''' windows_user, which the upload maps to the user's name.
     ''' </summary>
     Private Sub custompropertyb_Click(sender As Object, e As EventArgs) Handles custompropertyb.Click
-        dname = currentpath.Split("/")(0)
-        cpdomain.Text = dname
+        libraryname = currentpath.Split("/")(0)
+        cpdomain.Text = libraryname
         cpflist.Items.Clear()
         cpflist.Items.AddRange(IO.File.ReadAllLines(jobsfolder & currentjobname & "\fields.txt"))
         cpflist.Items.Add("windows_user")
@@ -396,7 +396,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub runbatchb_Click(sender As Object, e As EventArgs) Handles runbatchb.Click
-        startuploadfiless()
+        startuploadfiles()
     End Sub
 
 End Class

@@ -15,7 +15,7 @@ Public Class SettingsScreensTests
 
     Private Shared Sub OpenLocation(form As Form1)
         form.locationb.PerformClick()
-        WaitFor(Function() Not form.geldoma.IsBusy)
+        WaitFor(Function() Not form.getlibraries.IsBusy)
     End Sub
 
     Private Shared Sub OpenCustomProperty(form As Form1)
