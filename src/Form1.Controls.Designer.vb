@@ -52,14 +52,14 @@ Partial Class Form1
     Friend WithEvents ppanel3 As System.Windows.Forms.Panel
     Friend WithEvents ToolStrip12 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripLabel6 As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents auto2l As System.Windows.Forms.ListBox
+    Friend WithEvents pathfields As System.Windows.Forms.ListBox
     Friend WithEvents ToolStrip11 As System.Windows.Forms.ToolStrip
     Friend WithEvents autoadd As System.Windows.Forms.ToolStripButton
     Friend WithEvents autodel As System.Windows.Forms.ToolStripButton
-    Friend WithEvents auto1l As System.Windows.Forms.ListBox
+    Friend WithEvents availablefields As System.Windows.Forms.ListBox
     Friend WithEvents ToolStrip10 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripLabel5 As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents tirfolders As System.Windows.Forms.TreeView
+    Friend WithEvents libraryfolders As System.Windows.Forms.TreeView
     Friend WithEvents ToolStrip9 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripLabel4 As System.Windows.Forms.ToolStripLabel
     Friend WithEvents imgList As System.Windows.Forms.ImageList

@@ -34,7 +34,7 @@ Partial Class Form1
         Me.ToolStrip17 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripLabel7 = New System.Windows.Forms.ToolStripLabel()
         Me.locationpanel = New System.Windows.Forms.Panel()
-        Me.tirfolders = New System.Windows.Forms.TreeView()
+        Me.libraryfolders = New System.Windows.Forms.TreeView()
         Me.imgList = New System.Windows.Forms.ImageList(Me.components)
         Me.ToolStrip9 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripLabel4 = New System.Windows.Forms.ToolStripLabel()
@@ -42,11 +42,11 @@ Partial Class Form1
         Me.samplepath = New System.Windows.Forms.TextBox()
         Me.ToolStrip12 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripLabel6 = New System.Windows.Forms.ToolStripLabel()
-        Me.auto2l = New System.Windows.Forms.ListBox()
+        Me.pathfields = New System.Windows.Forms.ListBox()
         Me.ToolStrip11 = New System.Windows.Forms.ToolStrip()
         Me.autoadd = New System.Windows.Forms.ToolStripButton()
         Me.autodel = New System.Windows.Forms.ToolStripButton()
-        Me.auto1l = New System.Windows.Forms.ListBox()
+        Me.availablefields = New System.Windows.Forms.ListBox()
         Me.ToolStrip10 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripLabel5 = New System.Windows.Forms.ToolStripLabel()
         Me.custompropertypanel = New System.Windows.Forms.Panel()
@@ -354,7 +354,7 @@ Partial Class Form1
         'locationpanel
         '
         Me.locationpanel.BackColor = System.Drawing.Color.White
-        Me.locationpanel.Controls.Add(Me.tirfolders)
+        Me.locationpanel.Controls.Add(Me.libraryfolders)
         Me.locationpanel.Controls.Add(Me.ToolStrip9)
         Me.locationpanel.Controls.Add(Me.ppanel3)
         Me.locationpanel.Dock = System.Windows.Forms.DockStyle.Fill
@@ -364,17 +364,17 @@ Partial Class Form1
         Me.locationpanel.Size = New System.Drawing.Size(776, 390)
         Me.locationpanel.TabIndex = 2
         '
-        'tirfolders
+        'libraryfolders
         '
-        Me.tirfolders.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.tirfolders.HideSelection = False
-        Me.tirfolders.ImageIndex = 0
-        Me.tirfolders.ImageList = Me.imgList
-        Me.tirfolders.Location = New System.Drawing.Point(5, 47)
-        Me.tirfolders.Name = "tirfolders"
-        Me.tirfolders.SelectedImageIndex = 0
-        Me.tirfolders.Size = New System.Drawing.Size(312, 338)
-        Me.tirfolders.TabIndex = 5
+        Me.libraryfolders.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.libraryfolders.HideSelection = False
+        Me.libraryfolders.ImageIndex = 0
+        Me.libraryfolders.ImageList = Me.imgList
+        Me.libraryfolders.Location = New System.Drawing.Point(5, 47)
+        Me.libraryfolders.Name = "libraryfolders"
+        Me.libraryfolders.SelectedImageIndex = 0
+        Me.libraryfolders.Size = New System.Drawing.Size(312, 338)
+        Me.libraryfolders.TabIndex = 5
         '
         'imgList
         '
@@ -412,9 +412,9 @@ Partial Class Form1
         Me.ppanel3.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.ppanel3.Controls.Add(Me.samplepath)
         Me.ppanel3.Controls.Add(Me.ToolStrip12)
-        Me.ppanel3.Controls.Add(Me.auto2l)
+        Me.ppanel3.Controls.Add(Me.pathfields)
         Me.ppanel3.Controls.Add(Me.ToolStrip11)
-        Me.ppanel3.Controls.Add(Me.auto1l)
+        Me.ppanel3.Controls.Add(Me.availablefields)
         Me.ppanel3.Controls.Add(Me.ToolStrip10)
         Me.ppanel3.Dock = System.Windows.Forms.DockStyle.Right
         Me.ppanel3.Location = New System.Drawing.Point(317, 5)
@@ -456,16 +456,16 @@ Partial Class Form1
         Me.ToolStripLabel6.Size = New System.Drawing.Size(127, 30)
         Me.ToolStripLabel6.Text = "Current Path:"
         '
-        'auto2l
+        'pathfields
         '
-        Me.auto2l.Dock = System.Windows.Forms.DockStyle.Top
-        Me.auto2l.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.auto2l.FormattingEnabled = True
-        Me.auto2l.ItemHeight = 15
-        Me.auto2l.Location = New System.Drawing.Point(0, 160)
-        Me.auto2l.Name = "auto2l"
-        Me.auto2l.Size = New System.Drawing.Size(450, 94)
-        Me.auto2l.TabIndex = 2
+        Me.pathfields.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pathfields.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.pathfields.FormattingEnabled = True
+        Me.pathfields.ItemHeight = 15
+        Me.pathfields.Location = New System.Drawing.Point(0, 160)
+        Me.pathfields.Name = "pathfields"
+        Me.pathfields.Size = New System.Drawing.Size(450, 94)
+        Me.pathfields.TabIndex = 2
         '
         'ToolStrip11
         '
@@ -497,16 +497,16 @@ Partial Class Form1
         Me.autodel.Size = New System.Drawing.Size(73, 24)
         Me.autodel.Text = "Delete..."
         '
-        'auto1l
+        'availablefields
         '
-        Me.auto1l.Dock = System.Windows.Forms.DockStyle.Top
-        Me.auto1l.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.auto1l.FormattingEnabled = True
-        Me.auto1l.ItemHeight = 15
-        Me.auto1l.Location = New System.Drawing.Point(0, 29)
-        Me.auto1l.Name = "auto1l"
-        Me.auto1l.Size = New System.Drawing.Size(450, 94)
-        Me.auto1l.TabIndex = 0
+        Me.availablefields.Dock = System.Windows.Forms.DockStyle.Top
+        Me.availablefields.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.availablefields.FormattingEnabled = True
+        Me.availablefields.ItemHeight = 15
+        Me.availablefields.Location = New System.Drawing.Point(0, 29)
+        Me.availablefields.Name = "availablefields"
+        Me.availablefields.Size = New System.Drawing.Size(450, 94)
+        Me.availablefields.TabIndex = 0
         '
         'ToolStrip10
         '

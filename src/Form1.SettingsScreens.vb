@@ -137,7 +137,7 @@ Partial Public Class Form1
     End Sub
     ''' <summary>
     ''' Runs on the getlibraries worker and fills the off-screen librarytree. RunWorkerCompleted
-    ''' copies it into tirfolders on the UI thread.
+    ''' copies it into libraryfolders on the UI thread.
     ''' </summary>
     Private Sub loadlibrary()
         librarytree = New TreeView
@@ -209,7 +209,7 @@ Partial Public Class Form1
     End Sub
     Private Sub getlibraries_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles getlibraries.RunWorkerCompleted
         pinit.SendToBack()
-        tirfolders.Nodes.Clear()
+        libraryfolders.Nodes.Clear()
         With locationpanel
             .BringToFront()
             .Dock = DockStyle.Fill
@@ -217,18 +217,18 @@ Partial Public Class Form1
 
         End With
         ppanel3.Visible = False
-        auto1l.Items.Clear()
-        auto2l.Items.Clear()
+        availablefields.Items.Clear()
+        pathfields.Items.Clear()
 
         If librarytree.Nodes.Count > 0 Then
             For Each librarynode As TreeNode In librarytree.Nodes
-                Dim mnode As TreeNode = tirfolders.Nodes.Add(librarynode.Text)
+                Dim mnode As TreeNode = libraryfolders.Nodes.Add(librarynode.Text)
                 mnode.Tag = librarynode.Text
             Next
             Dim jobfolder As String = jobsfolder & currentjobname & "\"
             Dim atend As Boolean = False
             ' The path fields are loaded first so that fields already used in the path are not
-            ' offered again in auto1l.
+            ' offered again in availablefields.
             loadcurrentpath()
             Dim fieldsreader As New System.IO.StreamReader(jobfolder & "fields.txt")
             Do Until atend = True
@@ -236,8 +236,8 @@ Partial Public Class Form1
                 ' For strings, comparing with Nothing also matches "", so blank lines are skipped.
                 ' An empty file gives one ReadLine of Nothing before EndOfStream ends the loop.
                 If fieldname <> Nothing Then
-                    If auto2l.Items.Contains(fieldname) = False Then
-                        If auto1l.Items.Contains(fieldname) = False Then auto1l.Items.Add(fieldname)
+                    If pathfields.Items.Contains(fieldname) = False Then
+                        If availablefields.Items.Contains(fieldname) = False Then availablefields.Items.Add(fieldname)
                     End If
                 End If
                 atend = fieldsreader.EndOfStream
@@ -247,20 +247,20 @@ Partial Public Class Form1
             ppanel3.Visible = True
         Else
             ' The "NO" tag marks this placeholder, and AfterSelect ignores it.
-            Dim mnode As TreeNode = tirfolders.Nodes.Add("No Libraries Found")
+            Dim mnode As TreeNode = libraryfolders.Nodes.Add("No Libraries Found")
             mnode.Tag = "NO"
             ppanel3.Visible = False
         End If
     End Sub
 
     ''' <summary>
-    ''' Collects each &lt;name&gt; token of currentpath into auto2l in order, without duplicates.
-    ''' For example "Lib/&lt;Batch&gt;/&lt;Date&gt;/" gives Batch, then Date. A "&lt;" restarts the
-    ''' token, and an unclosed token at the end is dropped.
+    ''' Collects each &lt;name&gt; token of currentpath into pathfields in order, without
+    ''' duplicates. For example "Lib/&lt;Batch&gt;/&lt;Date&gt;/" gives Batch, then Date. A "&lt;"
+    ''' restarts the token, and an unclosed token at the end is dropped.
     ''' </summary>
     Private Sub loadcurrentpath()
 
-        auto2l.Items.Clear()
+        pathfields.Items.Clear()
         Dim fieldtag As String = ""
         Dim intag As Boolean = False
         For Each char1 As Char In currentpath
@@ -276,8 +276,8 @@ Partial Public Class Form1
                 End If
             Else
                 If char1 = ">" Then
-                    If auto2l.Items.Contains(fieldtag) = False Then
-                        auto2l.Items.Add(fieldtag)
+                    If pathfields.Items.Contains(fieldtag) = False Then
+                        pathfields.Items.Add(fieldtag)
                     End If
                 End If
             End If
@@ -285,10 +285,10 @@ Partial Public Class Form1
         Next
         samplepath.Text = currentpath
     End Sub
-    Private Sub tirfolders_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tirfolders.AfterSelect
+    Private Sub libraryfolders_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles libraryfolders.AfterSelect
         Try
             Me.Cursor = Cursors.WaitCursor
-            selectnode = tirfolders.SelectedNode
+            selectnode = libraryfolders.SelectedNode
             If selectnode.Tag = "NO" Then
             Else
                 foldertree = New TreeView
@@ -332,14 +332,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds the node tag followed by one "&lt;field&gt;/" per entry of auto2l in list order. For
-    ''' example "Lib/Sub" with A and B gives "Lib/Sub/&lt;A&gt;/&lt;B&gt;/". With no node selected,
-    ''' the folder part before the first "&lt;" is kept.
+    ''' Builds the node tag followed by one "&lt;field&gt;/" per entry of pathfields in list order.
+    ''' For example "Lib/Sub" with A and B gives "Lib/Sub/&lt;A&gt;/&lt;B&gt;/". With no node
+    ''' selected, the folder part before the first "&lt;" is kept.
     ''' </summary>
     Private Sub makesamplepath()
-        Dim sn As TreeNode = tirfolders.SelectedNode
+        Dim sn As TreeNode = libraryfolders.SelectedNode
         Dim newpath As String = "/"
-        For Each pathfield As String In auto2l.Items
+        For Each pathfield As String In pathfields.Items
             newpath = newpath & "<" & pathfield & ">/"
         Next
         If sn Is Nothing Then
@@ -403,10 +403,10 @@ Partial Public Class Form1
             ws = Nothing
         End Try
     End Sub
-    Private Sub auto1l_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles auto1l.SelectedIndexChanged
+    Private Sub availablefields_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles availablefields.SelectedIndexChanged
 
         Try
-            If auto1l.Text = "" Then
+            If availablefields.Text = "" Then
                 autoadd.Enabled = False
             Else
                 autoadd.Enabled = True
@@ -415,10 +415,10 @@ Partial Public Class Form1
 
         End Try
     End Sub
-    Private Sub auto2l_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles auto2l.SelectedIndexChanged
+    Private Sub pathfields_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles pathfields.SelectedIndexChanged
 
         Try
-            If auto2l.Text = "" Then
+            If pathfields.Text = "" Then
                 autodel.Enabled = False
             Else
                 autodel.Enabled = True
@@ -428,18 +428,18 @@ Partial Public Class Form1
         End Try
     End Sub
     Private Sub autoadd_Click(sender As System.Object, e As System.EventArgs) Handles autoadd.Click
-        ' autoadd is enabled only while auto1l has a selection, so itemindex is expected to be valid.
+        ' autoadd is enabled only while availablefields has a selection, so itemindex is expected
+        ' to be valid.
+        Dim itemindex As Integer = availablefields.SelectedIndex
 
-        Dim itemindex As Integer = auto1l.SelectedIndex
-
-        auto2l.Items.Add(auto1l.Items.Item(itemindex))
-        auto1l.Items.RemoveAt(itemindex)
+        pathfields.Items.Add(availablefields.Items.Item(itemindex))
+        availablefields.Items.RemoveAt(itemindex)
         makesamplepath()
     End Sub
     Private Sub autodel_Click(sender As System.Object, e As System.EventArgs) Handles autodel.Click
-        Dim itemindex As Integer = auto2l.SelectedIndex
-        auto1l.Items.Add(auto2l.Items.Item(itemindex))
-        auto2l.Items.RemoveAt(itemindex)
+        Dim itemindex As Integer = pathfields.SelectedIndex
+        availablefields.Items.Add(pathfields.Items.Item(itemindex))
+        pathfields.Items.RemoveAt(itemindex)
         makesamplepath()
     End Sub
 

@@ -34,7 +34,7 @@ Public Class SettingsScreensTests
                 For Each seen In {({"sysadmin", "admin"}, "Finance HR"), ({"anna", "anna1"}, "Finance"), ({"ben", "ben1"}, "Finance"), ({"carl", "carl1"}, "No Libraries Found")}
                     Dim form As Form1 = StartAs(seen.Item1(0), seen.Item1(1))
                     OpenLocation(form)
-                    Assert.Equal(seen.Item2, String.Join(" ", form.tirfolders.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t)))
+                    Assert.Equal(seen.Item2, String.Join(" ", form.libraryfolders.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t)))
                     Assert.True(form.locationpanel.Visible)
                     form.Close()
                 Next
@@ -48,25 +48,25 @@ Public Class SettingsScreensTests
                 Directory.CreateDirectory(Path.Combine(ServerFolder, "Finance", "2021"))
                 Dim form As Form1 = StartAs("anna", "anna1")
                 OpenLocation(form)
-                Assert.Equal({"pagecount", "Customer", "InvoiceNo", "InvoiceDate"}, form.auto1l.Items.Cast(Of String))
-                form.tirfolders.SelectedNode = form.tirfolders.Nodes(0)
-                Dim year As TreeNode = form.tirfolders.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "2021")
+                Assert.Equal({"pagecount", "Customer", "InvoiceNo", "InvoiceDate"}, form.availablefields.Items.Cast(Of String))
+                form.libraryfolders.SelectedNode = form.libraryfolders.Nodes(0)
+                Dim year As TreeNode = form.libraryfolders.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "2021")
                 Assert.Equal("Finance/2021", year.Tag)
-                form.tirfolders.SelectedNode = year
-                form.auto1l.SelectedItem = "Customer"
+                form.libraryfolders.SelectedNode = year
+                form.availablefields.SelectedItem = "Customer"
                 form.autoadd.PerformClick()
                 Assert.Equal("Finance/2021/<Customer>/", form.samplepath.Text)
                 Assert.Equal("Finance/2021/<Customer>/", JobFile(form, "location.txt")(0))
                 Assert.Equal(Drawing.Color.PaleGreen, form.locationb.BackColor)
-                form.auto2l.SelectedItem = "Customer"
+                form.pathfields.SelectedItem = "Customer"
                 form.autodel.PerformClick()
                 Assert.Equal("Finance/2021/", JobFile(form, "location.txt")(0))
-                Assert.Contains("Customer", form.auto1l.Items.Cast(Of String))
+                Assert.Contains("Customer", form.availablefields.Items.Cast(Of String))
 
                 form.samplepath.Text = "Finance/<InvoiceDate¬YYYY>/<Customer>/"
                 Assert.Equal("Finance/<InvoiceDate¬YYYY>/<Customer>/", JobFile(form, "location.txt")(0))
                 OpenLocation(form)
-                Assert.Equal({"InvoiceDate¬YYYY", "Customer"}, form.auto2l.Items.Cast(Of String))
+                Assert.Equal({"InvoiceDate¬YYYY", "Customer"}, form.pathfields.Items.Cast(Of String))
                 form.samplepath.Text = ""
                 Assert.False(File.Exists(GetField(form, "jobsfolder") & "Invoices/location.txt"))
                 Assert.Equal(Drawing.Color.MistyRose, form.locationb.BackColor)
