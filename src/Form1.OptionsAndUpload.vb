@@ -306,7 +306,6 @@ Partial Public Class Form1
         uplogfolder = optionsreader.ReadLine
         optionsreader.Close()
 
-
         ' Before this point xfieldpath is the path of a file, and its first line becomes the path.
         ' "NO" turns the "x" rule off.
         If My.Computer.FileSystem.FileExists(xfieldpath) = True Then
@@ -426,7 +425,6 @@ Partial Public Class Form1
                                     daytext = "0" & datevalue.Day.ToString
                                 End If
                                 fieldvalue = daytext
-
                             End If
 
                         End If
@@ -545,7 +543,6 @@ Partial Public Class Form1
 
                     ' The first failing property ends the loop. uploadstatus is then "NO", and the
                     ' partial row is never sent.
-
                     If nofail = False Then
                         Exit For
 
@@ -661,7 +658,6 @@ Partial Public Class Form1
         datepicker.Value = CDate("01/01/1910")
         Try
             datepicker.Value = CDate(datetext)
-
 
         Catch ex As Exception
 
